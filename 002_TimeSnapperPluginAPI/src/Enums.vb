@@ -25,6 +25,10 @@ Public Enum TimeSnapperEvent
     SnapshotArchivingCancel
     SnapshotArchiving
     ComputerIdle
+    ''' <summary>
+    ''' Raised once per loaded plugin, on the UI thread, with EventArgs.Empty.
+    ''' </summary>
+    PluginInitialised
 End Enum
 
 ''' <summary>

@@ -1,3 +1,5 @@
+Imports Win32 = TimeSnapper.Win32
+
 Namespace Snapper
 Public Class IdleTracker
 

@@ -11,7 +11,7 @@ Public Class ImageComparer
     ''' <summary>
     ''' Deriving from HashAlgorithm lets ComputeHash run HashCore over the bytes and then HashFinal.
     ''' </summary>
-    Private Class CRC32
+    Friend Class CRC32
         Inherits HashAlgorithm
 
         Private result As Int32
@@ -154,7 +154,7 @@ Public Class ImageComparer
 
     End Function
 
-    Private Shared Function GetBytesFromBitmap(ByVal bmp As Bitmap) As Byte()
+    Friend Shared Function GetBytesFromBitmap(ByVal bmp As Bitmap) As Byte()
 
         Dim rec As New Rectangle(0, 0, bmp.Width, bmp.Height)
         Dim bmpdata As System.Drawing.Imaging.BitmapData = bmp.LockBits(rec, System.Drawing.Imaging.ImageLockMode.ReadWrite, bmp.PixelFormat)

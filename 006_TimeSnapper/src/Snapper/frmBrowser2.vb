@@ -291,6 +291,12 @@ Public Class frmBrowser2
 #End Region
 
 #Region " Context menu for picturebox"
+    Public Enum ImageDisplayOptions
+        OriginalSizeCentered = 0
+        OriginalSizeTopLeft = 1
+        Stretched = 2
+    End Enum
+
     Private Sub SetImageDisplayOption(ByVal value As Integer)
         miViewOriginalSizeCentered.Checked = False
         miViewOriginalSizeTopLeft.Checked = False
@@ -320,11 +326,11 @@ Public Class frmBrowser2
                                                       miViewOriginalSizeTopLeft.Click, _
                                                       miViewStretched.Click
         If sender Is miViewOriginalSizeCentered Then
-            SetImageDisplayOption(BrowseByDay.ImageDisplayOptions.OriginalSizeCentered)
+            SetImageDisplayOption(frmBrowser2.ImageDisplayOptions.OriginalSizeCentered)
         ElseIf sender Is Me.miViewOriginalSizeTopLeft Then
-            SetImageDisplayOption(BrowseByDay.ImageDisplayOptions.OriginalSizeTopLeft)
+            SetImageDisplayOption(frmBrowser2.ImageDisplayOptions.OriginalSizeTopLeft)
         ElseIf sender Is Me.miViewStretched Then
-            SetImageDisplayOption(BrowseByDay.ImageDisplayOptions.Stretched)
+            SetImageDisplayOption(frmBrowser2.ImageDisplayOptions.Stretched)
         End If
 
     End Sub

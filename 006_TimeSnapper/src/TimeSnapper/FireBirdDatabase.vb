@@ -50,14 +50,16 @@ Class FireBirdDatabase
         m_dbPath = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "TimeSnapper\Database\")
       End If
     End If
+    ' Firebird opens the path as given, so on Linux it needs "/" separators.
+    m_dbPath = m_dbPath.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
 
     If CommandLineSwitches.UseServerVersion Then
-      ' ServerType=1 in the other branch selects the embedded engine, and this branch uses a
-      ' server on localhost. Pooling is off, so each Close fully releases the file, and every
-      ' helper here opens its own connection.
+      ' ServerType=1 in the other branch selects the embedded engine, which Firebird 3's client
+      ' library loads, and this branch uses a server on localhost. Pooling is off, so each Close
+      ' fully releases the file, and every helper here opens its own connection.
       m_cs = "Database=" & DbFilename & "; Userid=SYSDBA; Password=masterkey; DataSource=localhost; Port=3050; ForcedWrite=true; Pooling=false"
     Else
-      m_cs = "Database=" & DbFilename & "; Userid=SYSDBA; Password=masterkey; ServerType=1; ForcedWrite=true; Pooling=false"
+      m_cs = "Database=" & DbFilename & "; Userid=SYSDBA; Password=masterkey; ServerType=1; ClientLibrary=libfbclient.so.2; ForcedWrite=true; Pooling=false"
     End If
 
     CreateDatabase()
@@ -120,7 +122,7 @@ Class FireBirdDatabase
           FbConnection.CreateDatabase(m_cs)
           justCreated = True
         Catch ex2 As Exception
-          Throw New Exception("Unable to create TimeSnapper database using path '" & DbFilename & "'.  This might happen if you''re trying to store it on a network location which is not supported.  Error: " & vbCrLf & ex.Message, ex)
+          Throw New Exception("Unable to create TimeSnapper database using path '" & DbFilename & "'.  This might happen if you're trying to store it on a network location which is not supported.  Error: " & vbCrLf & ex.Message, ex)
         End Try
       End Try
       Log.WriteLine("New database created at: " & DbFilename)
@@ -228,8 +230,8 @@ Class FireBirdDatabase
 
   Private Sub MoveReportFilesIntoReportSubFolder()
     Dim reportFiles As New List(Of String)(New String() {"Common.xslt", _
-      "disk-Space-usage.xslt", _
-      "Flags.xslt", _
+      "disk-space-usage.xslt", _
+      "flags.xslt", _
       "IntroPage.html", _
       "productivity-grades.xslt", _
       "prog-stats.xslt", _
@@ -315,16 +317,17 @@ Class FireBirdDatabase
 
     Try
       Dim script As FbScript
-      script = New FbScript(New System.IO.StringReader(sqlScript))
+      script = New FbScript(sqlScript)
       script.Parse()
       Dim batchExecution As FbBatchExecution
-      batchExecution = New FbBatchExecution(cn, script)
+      batchExecution = New FbBatchExecution(cn)
+      batchExecution.AppendSqlStatements(script)
 
       ' Each statement runs on its own command from CreateCommand, and so on its own connection.
       ' cn is used only to build the batch.
-      For Each command As String In batchExecution.SqlStatements
-        sql = command
-        Dim c As FbCommand = CreateCommand(command)
+      For Each statement As FbStatement In batchExecution.Statements
+        sql = statement.Text
+        Dim c As FbCommand = CreateCommand(sql)
         Try
           c.ExecuteNonQuery()
         Catch ex As Exception
@@ -570,7 +573,7 @@ Class FireBirdDatabase
 
   Public Sub SetFlag(ByVal flag As Flag)
     Dim sse As New FlagSavingCancelEventArgs(flag, False)
-    Common.MySettings.NotifyPlugins(TimeSnapperEvent.FlagSaving, sse)
+    Common.MySettings.NotifyPlugins(TimeSnapperEvent.FlagSavingCancel, sse)
     If sse.Cancel Then
       Return
     End If
@@ -824,7 +827,7 @@ Class FireBirdDatabase
   Public Sub ArchiveTooOldSnapshots(ByVal allowedAge As Integer, ByVal archivePath As String)
     Log.WriteLine("ArchiveTooOldSnapshots START")
     Dim sca As New ArchivingCancelEventArgs(allowedAge, False)
-    Common.MySettings().NotifyPlugins(TimeSnapperEvent.Archiving, sca)
+    Common.MySettings().NotifyPlugins(TimeSnapperEvent.ArchivingCancel, sca)
     If sca.Cancel Then Return
     Log.WriteLine(" - GetActivityWithSnapshots START")
     ' The cut-off is allowedAge days before the current local time.
@@ -835,11 +838,11 @@ Class FireBirdDatabase
       While Not eof
         ' Plugins can veto each file before it is archived.
         Dim sda As New SnapshotArchivingCancelEventArgs(CInt(r(0)), r(1).ToString, archivePath, False)
-        Common.MySettings().NotifyPlugins(TimeSnapperEvent.SnapshotArchiving, sda)
+        Common.MySettings().NotifyPlugins(TimeSnapperEvent.SnapshotArchivingCancel, sda)
         If Not sda.Cancel Then
           If TryArchiveImage(CInt(r(0)), r(1).ToString, archivePath) Then
             Dim sad As New SnapshotArchivedEventArgs(r(1).ToString, archivePath)
-            Common.MySettings().NotifyPlugins(TimeSnapperEvent.SnapshotDeleted, sad)
+            Common.MySettings().NotifyPlugins(TimeSnapperEvent.SnapshotArchiving, sad)
           End If
         End If
         eof = Not r.Read
@@ -891,7 +894,7 @@ Class FireBirdDatabase
   Public Sub DeleteTooOldSnapshots(ByVal allowedAge As Integer)
     Log.WriteLine("DeleteTooOldSnapshots START")
     Dim sca As New ArchivingCancelEventArgs(allowedAge, False)
-    Common.MySettings().NotifyPlugins(TimeSnapperEvent.Archiving, sca)
+    Common.MySettings().NotifyPlugins(TimeSnapperEvent.ArchivingCancel, sca)
     If sca.Cancel Then Return
     Log.WriteLine(" - GetActivityWithSnapshots START")
     Dim r As FbDataReader = GetActivityWithSnapshotsForDeletion(Now.AddDays(-allowedAge))
@@ -900,7 +903,7 @@ Class FireBirdDatabase
       Log.WriteLine(" - GetActivityWithSnapshots END")
       While Not eof
         Dim sda As New SnapshotDeletingCancelEventArgs(CInt(r(0)), r(1).ToString, False)
-        Common.MySettings().NotifyPlugins(TimeSnapperEvent.SnapshotDeleting, sda)
+        Common.MySettings().NotifyPlugins(TimeSnapperEvent.SnapshotDeletingCancel, sda)
         If Not sda.Cancel Then
           If TryDeleteImage(CInt(r(0)), r(1).ToString) Then
             Dim sad As New SnapshotDeletedEventArgs(r(1).ToString)
@@ -1463,7 +1466,7 @@ Class FireBirdDatabase
       c2.Parameters.Add("@wordtype", FbDbType.Integer).Value = wordType
       c2.ExecuteNonQuery()
     Finally
-      CloseAndDispose(c2.Connection, c)
+      CloseAndDispose(c2.Connection, c2)
     End Try
 
     Return True

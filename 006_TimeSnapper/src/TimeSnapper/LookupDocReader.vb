@@ -100,13 +100,11 @@ Namespace TimeSnapper
 
         Public Function GetTextFieldInfo(ByVal textfieldNumber As Integer) As TextFieldInfo Implements ILookup.GetTextFieldInfo
             Dim fi = New TextFieldInfo
-            ' Subtraction binds tighter than "&", so field 1 reads column Text0 and field 6 reads
-            ' Text5.
-            Dim fieldName = "Text" & textfieldNumber - 1
+            Dim fieldName = "Text" & textfieldNumber
             fi.Caption = "Text " & textfieldNumber
             fi.Number = textfieldNumber
             fi.Type = "string"
-            ' For field 1 this builds: select distinct Text0 from flag where Text0 <> '' order by
+            ' For field 1 this builds: select distinct Text1 from flag where Text1 <> '' order by
             ' flagdate desc.
             fi.Query = "select distinct " & fieldName & " from flag where " & fieldName & " <> '' order by flagdate desc"
             Return fi

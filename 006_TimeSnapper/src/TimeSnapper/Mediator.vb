@@ -13,10 +13,10 @@ Namespace TimeSnapper
         Implements IDisposable
 
         Public Enum eOptionsTabPage
-            tabImageQuality
-            tabArchive
-            tabAdvancedOptions
-            tabProxy
+            tabImageQuality = 0
+            tabArchive = 1
+            tabAdvancedOptions = 3
+            tabProxy = 5
         End Enum
 
         Private m_mainForm As frmMain
@@ -181,9 +181,9 @@ Namespace TimeSnapper
         End Sub
 
         ''' <summary>
-        ''' The enum value is used as a tab index, so eOptionsTabPage must keep the same order as
-        ''' the pages of tabOptions. startingTab and ShowInTaskbar only apply when the form is
-        ''' created.
+        ''' The enum value is used as a tab index, so each eOptionsTabPage value must be the index
+        ''' of its page in tabOptions (after frmOptions removes Integration). startingTab and
+        ''' ShowInTaskbar only apply when the form is created.
         ''' </summary>
         Public Sub ShowOptionsForm(ByVal startingTab As eOptionsTabPage, Optional ByVal ShowInTaskbar As Boolean = False)
             Dim frmOptions As frmOptions = m_frmOptions
@@ -251,9 +251,8 @@ Namespace TimeSnapper
             ' In Visual Basic, Nothing equals an empty string. An empty or Nothing entry therefore
             ' returns Nothing without a message.
             If password <> String.Empty Then
-                ' Option Compare Text is set for this file, so this password comparison ignores
-                ' case.
-                If password = mySettings.ProtectionPassword Then
+                ' Compared ordinally: Option Compare Text would ignore case here.
+                If String.Equals(password, mySettings.ProtectionPassword) Then
                     GetPassword = password
                 Else
                     MessageBox.Show("Invalid password", "Password required", MessageBoxButtons.OK)

@@ -30,7 +30,9 @@ Class OldVersionImporter
 #Region " Private methods to do the work "
 
     Private Sub ImportFrom1_6()
-        Dim dirs() As String = Directory.GetDirectories(Folder, "????-??-??")
+        ' A Settings.ini without Path leaves the default folder, which may not exist.
+        Dim dirs() As String = Nothing
+        If Directory.Exists(Folder) Then dirs = Directory.GetDirectories(Folder, "????-??-??")
 
         Log.WriteLine("Starting import of images")
 

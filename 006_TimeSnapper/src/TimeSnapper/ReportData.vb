@@ -250,13 +250,13 @@ Namespace TimeSnapper
                                      timespent})
                         Next
 
-                        RemoveColIfNoData("TEXT1", dt)
-                        RemoveColIfNoData("TEXT2", dt)
-                        RemoveColIfNoData("TEXT3", dt)
-                        RemoveColIfNoData("TEXT4", dt)
-                        RemoveColIfNoData("TEXT5", dt)
-                        RemoveColIfNoData("TEXT6", dt)
-                        RemoveColIfNoData("COMMENT", dt)
+                        RemoveColIfNoData("TEXT1", flagsTable)
+                        RemoveColIfNoData("TEXT2", flagsTable)
+                        RemoveColIfNoData("TEXT3", flagsTable)
+                        RemoveColIfNoData("TEXT4", flagsTable)
+                        RemoveColIfNoData("TEXT5", flagsTable)
+                        RemoveColIfNoData("TEXT6", flagsTable)
+                        RemoveColIfNoData("COMMENT", flagsTable)
                     End If
                 End If
             End If
@@ -413,8 +413,8 @@ Namespace TimeSnapper
                     If Not card.IsEmpty Then
 
                         Dim dtDate As Date = m_filter.DateFrom
-                        ' DateTo is inclusive. Each step keeps the time of day of DateFrom.
-                        Do While dtDate <= m_filter.DateTo
+                        ' DateTo is exclusive, as in the queries. Each step keeps the time of day of DateFrom.
+                        Do While dtDate < m_filter.DateTo
 
                             'Allow the report to be cancelled during prod score calculation
                             If Not NotifyObserver(String.Format("Calculating Productivity Grade for day {0}", dtDate.ToShortDateString)) Then

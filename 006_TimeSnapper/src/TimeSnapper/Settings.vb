@@ -413,6 +413,7 @@ Namespace TimeSnapper
                 If Value <> 0 Then
                     User32.RegisterHotkey(System.IntPtr.Zero, 1, User32.MOD_WIN, Value)
                 End If
+                m_currentGlobalShortcut = Value
                 Common.DB.SetOption("ShortcutFormGlobalShortcut", Value.ToString)
             End Set
         End Property
@@ -509,7 +510,7 @@ Namespace TimeSnapper
             End Set
         End Property
 
-        Public Property LookupRedirect(ByVal KeyValue() As Integer) As String
+        Public Property LookupRedirect(ByVal ParamArray KeyValue() As Integer) As String
             Get
                 Return Common.DB.GetOption("LookupQuery" & "," & KeyValue(0) & "," & KeyValue(1), String.Empty)
             End Get
@@ -1317,6 +1318,7 @@ Namespace TimeSnapper
             LoadPlugins(PluginsUserDirectory)
             LoadPlugins(PluginsDirectory)
             If m_PlugIns IsNot Nothing Then
+                NotifyPlugins(TimeSnapperEvent.PluginInitialised, EventArgs.Empty)
                 NotifyPlugins(TimeSnapperEvent.PluginsLoaded, New TimeSnapperPluginAPI.PluginsLoadedEventArgs(m_PlugIns))
             End If
         End Sub
@@ -1326,7 +1328,8 @@ Namespace TimeSnapper
                 Log.WriteLine("No plugin folder found at " & pluginPath, False)
                 Exit Sub
             End If
-            Dim pluginFiles() As String = IO.Directory.GetFiles(pluginPath, "*plugin.dll")
+            ' Matched here, not by the GetFiles pattern, which is case-sensitive on Linux.
+            Dim pluginFiles() As String = Array.FindAll(IO.Directory.GetFiles(pluginPath, "*.dll"), Function(f) f.EndsWith("plugin.dll", StringComparison.OrdinalIgnoreCase))
             If pluginFiles Is Nothing Or pluginFiles.Length() = 0 Then
                 pluginFiles = IO.Directory.GetFiles(pluginPath, "*.dll")
                 If pluginFiles.Length <> 0 Then

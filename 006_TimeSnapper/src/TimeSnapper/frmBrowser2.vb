@@ -104,8 +104,8 @@ Friend Class frmBrowser2
         End If
 
         If Not m_PluginMenuItemsAdded Then
-            PluginMenuHelper.AddPluginMenuItems(Me.mnuImageActions, TimeSnapperPluginAPI.TimeSnapperMenu.DayBrowserImageActions, AddressOf Me.GetDayBrowserEventArgs, 4)
-            PluginMenuHelper.AddPluginMenuItems(Me.mnuTimeBar, TimeSnapperPluginAPI.TimeSnapperMenu.TimeBar, AddressOf Me.GetTimeBarEventArgs, 4)
+            PluginMenuHelper.AddPluginMenuItems(Me.mnuImageActions, TimeSnapperPluginAPI.TimeSnapperMenu.DayBrowserContext, AddressOf Me.GetDayBrowserEventArgs, 4)
+            PluginMenuHelper.AddPluginMenuItems(Me.mnuTimeBar, TimeSnapperPluginAPI.TimeSnapperMenu.TimeBarContext, AddressOf Me.GetTimeBarEventArgs, 4)
             m_PluginMenuItemsAdded = True
         End If
     End Sub
@@ -383,10 +383,10 @@ Friend Class frmBrowser2
                 ' mode only rows marked True are dropped. In Productive mode only rows marked
                 ' False are dropped.
                 If (productivityLevel Is Nothing OrElse productivityLevel = True) AndAlso _
-                    m_displayMode = Controls.TimeBar.DisplayMode.UnProductive AndAlso productivityLevel IsNot Nothing Then
+                    m_displayMode = TimeSnapper.Controls.TimeBar.DisplayMode.ShowUnproductiveOnly AndAlso productivityLevel IsNot Nothing Then
                     Show = False
                 ElseIf (productivityLevel = False) AndAlso
-                    m_displayMode = Controls.TimeBar.DisplayMode.Productive AndAlso productivityLevel IsNot Nothing Then
+                    m_displayMode = TimeSnapper.Controls.TimeBar.DisplayMode.ShowProductiveOnly AndAlso productivityLevel IsNot Nothing Then
                     Show = False
                 End If
             Else
@@ -649,8 +649,8 @@ Friend Class frmBrowser2
 
     Private Sub frmBrowser2_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         If MySettings.MenuItemsUpdated Then
-            PluginMenuHelper.AddUpdatedPluginMenuItems(Me.mnuImageActions, TimeSnapperPluginAPI.TimeSnapperMenu.DayBrowserImageActions, AddressOf Me.GetDayBrowserEventArgs, 4)
-            PluginMenuHelper.AddUpdatedPluginMenuItems(Me.mnuTimeBar, TimeSnapperPluginAPI.TimeSnapperMenu.TimeBar, AddressOf Me.GetTimeBarEventArgs, 4)
+            PluginMenuHelper.AddUpdatedPluginMenuItems(Me.mnuImageActions, TimeSnapperPluginAPI.TimeSnapperMenu.DayBrowserContext, AddressOf Me.GetDayBrowserEventArgs, 4)
+            PluginMenuHelper.AddUpdatedPluginMenuItems(Me.mnuTimeBar, TimeSnapperPluginAPI.TimeSnapperMenu.TimeBarContext, AddressOf Me.GetTimeBarEventArgs, 4)
         End If
     End Sub
 
@@ -1103,13 +1103,13 @@ Friend Class frmBrowser2
     ''' </summary>
     Private Function DetermineDisplayMode(ByVal filterText As String) As Controls.TimeBar.DisplayMode
         If Not MySettings.DayBrowserShowScore Then
-            Return Controls.TimeBar.DisplayMode.Normal
+            Return TimeSnapper.Controls.TimeBar.DisplayMode.IgnoreProductivity
         ElseIf filterText = "(Productive time)" Then
-            Return Controls.TimeBar.DisplayMode.Productive
+            Return TimeSnapper.Controls.TimeBar.DisplayMode.ShowProductiveOnly
         ElseIf filterText = "(Unproductive time)" Then
-            Return Controls.TimeBar.DisplayMode.UnProductive
+            Return TimeSnapper.Controls.TimeBar.DisplayMode.ShowUnproductiveOnly
         Else
-            Return Controls.TimeBar.DisplayMode.SpecificProgram
+            Return TimeSnapper.Controls.TimeBar.DisplayMode.ShowProductiviteAndUnproductive
         End If
 
     End Function
@@ -1119,8 +1119,8 @@ Friend Class frmBrowser2
         m_displayMode = DetermineDisplayMode(filterText)
         ' Productive and Unproductive are handled by GetTimePoints, and a blank filter keeps every
         ' row. Only a program filter removes rows here.
-        If m_displayMode <> Controls.TimeBar.DisplayMode.Productive AndAlso _
-            m_displayMode <> Controls.TimeBar.DisplayMode.UnProductive AndAlso _
+        If m_displayMode <> TimeSnapper.Controls.TimeBar.DisplayMode.ShowProductiveOnly AndAlso _
+            m_displayMode <> TimeSnapper.Controls.TimeBar.DisplayMode.ShowUnproductiveOnly AndAlso _
             filterText <> "" Then
             Dim filter As New TimeSnapperPluginAPI.Filter
             ' The text is wrapped in wildcards so it matches anywhere in the program name or

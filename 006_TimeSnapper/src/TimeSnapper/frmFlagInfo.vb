@@ -104,8 +104,8 @@ Friend Class frmFlagInfo
                 If m_flag Is Nothing Then m_flag = New Flag
 
                 .FlagDate = DateTimeValue()
-                ' Every save stores the type NOTE, which also becomes the default type below.
-                .FlagType = "NOTE"
+                ' A flag without a type is saved as NOTE; its type becomes the default type below.
+                If .FlagType = "" Then .FlagType = "NOTE"
                 .Comment = txtComment.Text
                 .Color = lblColor.BackColor
 

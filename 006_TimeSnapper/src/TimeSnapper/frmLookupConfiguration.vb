@@ -37,6 +37,25 @@ Partial Public Class frmLookupConfiguration
 
 #Region " Event Handlers "
 
+    ''' <summary>
+    ''' Fills the form from the field info. The keyword combo is bound first and only then
+    ''' handled, so binding does not insert a keyword into the query.
+    ''' </summary>
+    Private Sub frmLookupConfiguration_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        m_redirectTextBoxes = New TextBox() {TextBox1, TextBox2, TextBox3, TextBox4, TextBox5, TextBox6}
+        m_lookupLabels = New Label() {lblLookup1, lblLookup2, lblLookup3, lblLookup4, lblLookup5, lblLookup6}
+        For index As Integer = 1 To 6
+            m_redirectTextBoxes(index - 1).Text = m_fieldInfo(index)
+            m_lookupLabels(index - 1).Text = m_captions(index - 1)
+        Next
+        chkLookupEnabled.Checked = m_fieldInfo.Enabled
+        txtCaption.Text = m_fieldInfo.Caption
+        txtFieldName.Text = m_fieldInfo.FieldName
+        txtQuery.Text = m_fieldInfo.Query
+        PopulateCombo()
+        AddHandler cboKeywords.SelectedIndexChanged, AddressOf cboKeywords_SelectedIndexChanged
+    End Sub
+
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         m_fieldInfo.Enabled = chkLookupEnabled.Checked
 

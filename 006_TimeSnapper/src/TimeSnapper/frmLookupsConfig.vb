@@ -182,14 +182,14 @@ Public Class frmLookupsConfig
         For Each textField As TextFieldInfo In textFieldInfo
             l_Num = textField.Number
             ' Settings are keyed by each field's own Number, not by its position in the array.
-            Common.MySettings.Lookups(l_Num) = textField.Caption
+            Common.MySettings()(l_Num) = textField.Caption
             Common.MySettings.LookupEnabled(l_Num) = textField.Enabled
             Common.MySettings.LookupFieldName(l_Num) = textField.FieldName
             Common.MySettings.LookupQuery(l_Num) = textField.Query
             ' Redirect slots are numbered 1 to 6, matching the six task fields.
             For index As Integer = 1 To 6
                 'Saving the redirects directly is done to avoid the query being blitzed whilst its being assigned
-                Dim redirectedField As String = textField.RedirectedFields(index)
+                Dim redirectedField As String = textField.RedirectFields(index)
                 Common.MySettings.LookupRedirect(l_Num, index) = redirectedField
             Next
         Next

@@ -566,7 +566,7 @@ Partial Friend Class frmOptions
             Next
 
             cboPlugins.DisplayMember = "Name"
-            cboPlugins.ValueMember = "Guid"
+            cboPlugins.ValueMember = "Plugin"
             cboPlugins.DataSource = dt
 
             ' ShowPlugin sets chkEnablePlugin.Checked before the handler is attached, so loading
@@ -938,7 +938,7 @@ Partial Friend Class frmOptions
             Dim assemblyName As String
             Dim pluginsLoaded As List(Of String) = New List(Of String)
             For Each assemblyName In assembliesAdded
-                pluginsLoaded = MySettings.LoadPluginFile(assemblyName, True)
+                pluginsLoaded.AddRange(MySettings.LoadPluginFile(assemblyName, True))
             Next
 
             If pluginsLoaded.Count = 0 Then
@@ -954,7 +954,7 @@ Partial Friend Class frmOptions
                 cboPlugins.DataSource = Nothing
                 cboPlugins.Items.Clear()
                 LoadPluginsCombo()
-                Me.cboPlugins.FindString(pluginsLoaded(0))
+                Me.cboPlugins.SelectedIndex = Me.cboPlugins.FindString(pluginsLoaded(0))
             End If
 
         End If

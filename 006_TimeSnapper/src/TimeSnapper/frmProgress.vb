@@ -80,7 +80,7 @@ Public Class frmProgress
             lblText.Refresh()
         End If
     End Sub
-    Sub SetPercentage(ByVal percentage As Integer)
+    Sub SetPercentage(ByVal percentage As Integer) Implements IProgressObserver.SetPercentage
         If InvokeRequired Then
             Invoke(New SetPercentageDelegate(AddressOf SetPercentage), percentage)
         Else

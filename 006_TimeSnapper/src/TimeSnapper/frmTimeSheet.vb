@@ -21,7 +21,7 @@ Friend Class frmTimeSheet
 
         Dim itemIdx As Integer
         For itemIdx = 1 To 6
-            Dim lookupInfo As LookupInfo
+            Dim lookupInfo As TextFieldInfo
             lookupInfo = MyLookup().GetTextFieldInfo(itemIdx)
         Next
 
