@@ -30,7 +30,8 @@ Public Class Snapper
             info.Image = bmp
             info.Format = ImageFormat
             info.Quality = Quality
-            info.Destination = filenameWithoutExtension & GetExtension(ImageFormat)
+            ' "\" in the path becomes the system's separator, so the returned path also opens as an image on Linux.
+            info.Destination = (filenameWithoutExtension & GetExtension(ImageFormat)).Replace("\"c, Path.DirectorySeparatorChar)
             info.Crc32 = BitConverter.ToInt32(New Global.Snapper.ImageComparer.CRC32().ComputeHash(Global.Snapper.ImageComparer.GetBytesFromBitmap(bmp)), 0)
 
             If Not IsForPreviewOnly Then
