@@ -579,7 +579,7 @@ Partial Public Class TimeBar
 
             If crawlToSeek > 0 And indexToSeek >= Me.m_points.Count Then
                 indexToSeek = 0
-            ElseIf crawlToSeek < 0 And indexToSeek <= 0 Then
+            ElseIf crawlToSeek < 0 And indexToSeek < 0 Then
                 indexToSeek = Me.m_points.Count - 1
             End If
 

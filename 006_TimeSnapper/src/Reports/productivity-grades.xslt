@@ -16,10 +16,7 @@
           </xsl:for-each>
         </table>
       </xsl:when>
-      <xsl:otherwise>
-        <xsl:call-template name="empty"/>
-        <p>Grades need a scorecard: Go To -> Productivity Wizard...</p>
-      </xsl:otherwise>
+      <xsl:otherwise><xsl:call-template name="empty"/></xsl:otherwise>
     </xsl:choose>
   </xsl:template>
 </xsl:stylesheet>

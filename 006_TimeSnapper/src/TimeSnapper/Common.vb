@@ -100,10 +100,12 @@ Friend Module Common
     End Function
 
     ''' <summary>
-    ''' fromMinute and toMinute count minutes since midnight; both ends are included.
+    ''' fromMinute and toMinute count minutes since midnight; both ends are included. A range that
+    ''' ends before it starts runs past midnight (22:00 to 06:00).
     ''' </summary>
     Public Function IsInTimeRange(ByVal time As Date, ByVal fromMinute As Integer, ByVal toMinute As Integer) As Boolean
         Dim minute As Integer = time.Hour * 60 + time.Minute
+        If fromMinute > toMinute Then Return minute >= fromMinute OrElse minute <= toMinute
         Return minute >= fromMinute AndAlso minute <= toMinute
     End Function
 

@@ -95,7 +95,6 @@ Friend Class frmActivityGrid
 
         ' Setup the grid
         With grdActivity
-            .AutoSize = True
             .ShowEditingIcon = False
             .ShowCellErrors = False
             .AllowUserToAddRows = False

@@ -23,7 +23,7 @@ Namespace TimeSnapper
 
         Private m_cloudConfig As frmCloudConfig
         Private m_report As Report
-        Private m_htmlPath As String = ReportsLoader.GetIntroPagePath()
+        Private m_htmlPath As String = Path.GetFullPath(ReportsLoader.GetIntroPagePath())
 
         Sub New()
             Text = "Reports - TimeSnapper"
@@ -71,7 +71,7 @@ Namespace TimeSnapper
                 args.AddParam("title", "", report.Title)
                 args.AddParam("date-from", "", dtFrom.Value.ToString("d"))
                 args.AddParam("date-to", "", dtTo.Value.ToString("d"))
-                m_htmlPath = folder & report.DataKey & ".html"
+                m_htmlPath = Path.GetFullPath(folder & report.DataKey & ".html")
                 Using w As New StreamWriter(m_htmlPath)
                     xslt.Transform(Xml.XmlReader.Create(New StringReader(ds.GetXml())), args, w)
                 End Using

@@ -12,7 +12,7 @@ Namespace TimeSnapper
             Icon = MyResources.TimeSnapperIcon
             StartPosition = FormStartPosition.CenterParent
             Size = New Size(520, 360)
-            Dim txt As New TextBox With {.Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Vertical, .Dock = DockStyle.Fill}
+            Dim txt As New TextBox With {.Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Vertical, .Dock = DockStyle.Fill, .TabStop = False}
             txt.Text = "A keyword marks a snapshot as productive when the window title contains it (upper and lower case do not matter)." & vbCrLf & vbCrLf &
                 "Window title: ""Quarterly report.docx - Word""" & vbCrLf & "   matched by: quarterly report" & vbCrLf & vbCrLf &
                 "Window title: ""Issue 42: login fails - Bug Tracker - Mozilla Firefox""" & vbCrLf & "   matched by: bug tracker" & vbCrLf & vbCrLf &
