@@ -1,13 +1,13 @@
 ''' <summary>
 ''' Base of the program's forms. The designers set no Font, so every form gets the message-box
-''' font here, the one their AutoScaleDimensions (7 x 15) were laid out with.
+''' font here at 9 points, the one their AutoScaleDimensions (7 x 15) were laid out with.
 ''' </summary>
 Public Class BaseForm
 	Inherits Form
 
 	Public Sub New()
 		MyBase.New()
-		Me.Font = SystemFonts.MessageBoxFont
+		Me.Font = New Font(SystemFonts.MessageBoxFont.FontFamily, 9)
 	End Sub
 
 End Class
