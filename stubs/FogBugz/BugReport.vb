@@ -29,8 +29,10 @@ Public Class BugReport
     ''' The title names the exception type, the method that threw and the program version
     ''' (versionFormat gets Major, Minor, Build, Revision), so repeats of one fault land in one case.
     ''' </summary>
+    <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
     Public Sub SetException(ByVal ex As Exception, ByVal includeMessageInTitle As Boolean, ByVal versionFormat As String)
-        Dim v As Version = Assembly.GetEntryAssembly().GetName().Version
+        ' A host without an entry assembly (a test host, another domain) gives the caller's version.
+        Dim v As Version = If(Assembly.GetEntryAssembly(), Assembly.GetCallingAssembly()).GetName().Version
         m_description = ex.GetType().FullName
         If ex.TargetSite IsNot Nothing Then m_description &= " in " & ex.TargetSite.Name
         If includeMessageInTitle Then m_description &= ": " & ex.Message

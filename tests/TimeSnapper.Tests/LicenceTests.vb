@@ -10,6 +10,7 @@ Public Class LicenceTests
         Using New FreshDatabase("/dbfolder:" & FreshDatabase.NewFolder())
             Assert.False(Common.MySettings.ActiveLicense)
             Assert.Equal(30, Common.MySettings.ActiveTrialRemaining)
+            ' Read again as a later start does: the stored start must pass its own check.
             Assert.Equal(30, Common.MySettings.ActiveTrialRemaining)
             Using dialog As New frmTrialDialog(Common.MySettings.ActiveTrialRemaining)
                 Assert.Equal("30", dialog.lblDuration.Text)

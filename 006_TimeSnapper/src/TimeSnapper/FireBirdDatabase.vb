@@ -1143,7 +1143,7 @@ Class FireBirdDatabase
       If o Is DBNull.Value Then Return -1
       Return CDec(o)
     Finally
-      c.Dispose()
+      CloseAndDispose(c.Connection, c)
     End Try
   End Function
 
@@ -1400,6 +1400,7 @@ Class FireBirdDatabase
         Dim caption As String = CStr(dr(2))
         externalExcludes.AddWords(caption, total)
       End While
+      dr.Close()
     Catch ex As Exception
       dr.Close()
       Throw
@@ -1434,6 +1435,7 @@ Class FireBirdDatabase
           Log.WriteException(ex, "Cannot add word to word cloud rules, word: {0}, wordType {1}", word, wordType)
         End Try
       End While
+      dr.Close()
     Catch ex As Exception
       CloseAndDispose(c.Connection, c)
       Log.WriteException(ex, "Exception adding word rules")

@@ -95,6 +95,7 @@ Namespace TimeSnapper
             da.SelectCommand = cmd
             Dim ds = New DataSet
             da.Fill(ds)
+            Common.DB.CloseAndDispose(cmd.Connection, cmd)
             Return ds
         End Function
 

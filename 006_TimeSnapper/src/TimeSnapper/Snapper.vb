@@ -5,7 +5,7 @@ Imports TimeSnapperPluginAPI
 Namespace TimeSnapper
 ''' <summary>
 ''' Takes one screenshot and saves it. Used by the capture of the main window and by the preview in
-''' Options (IsForPreviewOnly: no plugin event, no checksum skip).
+''' Options (IsForPreviewOnly: no plugin event, and the shot is not remembered for SkipIfUnchanged).
 ''' </summary>
 Public Class Snapper
     Private Shared s_lastCrc32 As Integer
@@ -18,6 +18,10 @@ Public Class Snapper
     ''' </summary>
     Public CaptureScreen As Integer = 0
     Public IsForPreviewOnly As Boolean = False
+    ''' <summary>
+    ''' Nothing is saved when the image is the same as the last one taken.
+    ''' </summary>
+    Public SkipIfUnchanged As Boolean = False
 
     ''' <summary>
     ''' Saves the shot as filenameWithoutExtension plus the format's extension, encrypted with the
@@ -35,7 +39,7 @@ Public Class Snapper
             info.Crc32 = BitConverter.ToInt32(New Global.Snapper.ImageComparer.CRC32().ComputeHash(Global.Snapper.ImageComparer.GetBytesFromBitmap(bmp)), 0)
 
             If Not IsForPreviewOnly Then
-                If Common.MySettings.SkipSnapshotIfChecksumSame AndAlso info.Crc32 = s_lastCrc32 Then
+                If SkipIfUnchanged AndAlso info.Crc32 = s_lastCrc32 Then
                     Return Nothing
                 End If
                 s_lastCrc32 = info.Crc32
