@@ -54,12 +54,12 @@ Class FireBirdDatabase
     m_dbPath = m_dbPath.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
 
     If CommandLineSwitches.UseServerVersion Then
-      ' ServerType=1 in the other branch selects the embedded engine, which Firebird 3's client
-      ' library loads, and this branch uses a server on localhost. Pooling is off, so each Close
-      ' fully releases the file, and every helper here opens its own connection.
+      ' ServerType=1 in the other branch selects the embedded engine, and this branch uses a
+      ' server on localhost. Pooling is off, so each Close fully releases the file, and every
+      ' helper here opens its own connection.
       m_cs = "Database=" & DbFilename & "; Userid=SYSDBA; Password=masterkey; DataSource=localhost; Port=3050; ForcedWrite=true; Pooling=false"
     Else
-      m_cs = "Database=" & DbFilename & "; Userid=SYSDBA; Password=masterkey; ServerType=1; ClientLibrary=libfbclient.so.2; ForcedWrite=true; Pooling=false"
+      m_cs = "Database=" & DbFilename & "; Userid=SYSDBA; Password=masterkey; ServerType=1; ForcedWrite=true; Pooling=false"
     End If
 
     CreateDatabase()
