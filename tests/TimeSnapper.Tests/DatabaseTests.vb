@@ -63,6 +63,29 @@ Public Class DatabaseTests
     End Sub
 
     ''' <summary>
+    ''' The day browser's score, the Options statistics and the search read on threads of their own
+    ''' while the capture writes; each call opens and closes its own connection.
+    ''' </summary>
+    <Fact> Public Sub TwoThreadsUseTheDatabaseAtOnce()
+        TestDb.Folder()
+        Dim until As Date = Now.AddSeconds(5)
+        Dim reader As New Threading.Thread(Sub()
+                                               While Now < until
+                                                   Dim space As Long, count As Integer
+                                                   Common.DB.CalculateSpace(space, count)
+                                               End While
+                                           End Sub) With {.IsBackground = True}
+        Dim writer As New Threading.Thread(Sub()
+                                               While Now < until
+                                                   Common.DB.SetOption("T2Concurrent", Now.Ticks.ToString)
+                                               End While
+                                           End Sub) With {.IsBackground = True}
+        reader.Start()
+        writer.Start()
+        Assert.True(reader.Join(20000) And writer.Join(20000), "the database stopped answering")
+    End Sub
+
+    ''' <summary>
     ''' Needs the Firebird server on localhost:3050 (SYSDBA/masterkey) that .ci/run starts.
     ''' </summary>
     <Fact> Public Sub ServerSwitchCreatesTheDatabaseThroughTheLocalServer()

@@ -24,7 +24,7 @@ Public Class PluginTests
     ''' </summary>
     <Fact> Public Sub LoadPluginsLoadsBothAndOpeningHoursStopsMonitoringOutsideItsHours()
         TestDb.Folder()
-        Dim logFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "TimeSnapper")
+        Dim logFolder As String = Path.GetDirectoryName(TestDb.LogFile())
         Dim started As String = Now.ToString("yyyy-MM-dd HH:mm:ss")
         Dim interval As Integer = Common.MySettings.Interval
         Dim services As New PluginServices

@@ -17,4 +17,17 @@ Friend Module TestDb
         End If
         Return s_folder
     End Function
+
+    ''' <summary>
+    ''' The file Log writes, made with its folder and writing on again, as where a start without
+    ''' /dbfolder made the folder before the first line.
+    ''' </summary>
+    Public Function LogFile() As String
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim file As String = CStr(GetType(Log).GetField("LogFilename", flags).GetValue(Nothing)).Replace("\"c, "/"c)
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
+        IO.File.AppendAllText(file, "")
+        GetType(Log).GetField("s_writeToLog", flags).SetValue(Nothing, True)
+        Return file
+    End Function
 End Module

@@ -121,7 +121,7 @@ Public Class UpdateAndSupportTests
 
     <Fact> Public Sub AboutShowsTheVersionAndItsLogoMenuRunsFixDbAndTheSqlPad()
         TestDb.Folder()
-        Dim logFile As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "TimeSnapper", "TimeSnapper.log")
+        Dim logFile As String = TestDb.LogFile()
         Common.DB.SetOption("T3SqlPad", "before")
         Using boxes As New MessageBoxWatcher(DialogResult.OK), about As New frmAbout
             about.Show()

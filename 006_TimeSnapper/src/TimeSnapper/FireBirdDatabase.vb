@@ -72,6 +72,12 @@ Class FireBirdDatabase
     End Get
   End Property
 
+  ''' <summary>
+  ''' Opening and closing take turns across threads: the embedded Firebird 3 engine deadlocks when
+  ''' one thread attaches while another detaches the last connection of the same file.
+  ''' </summary>
+  Private Shared ReadOnly s_attachLock As New Object
+
   Private Function NewConnection() As FbConnection
     Dim result As FbConnection
     result = New FbConnection(m_cs)
@@ -81,7 +87,9 @@ Class FireBirdDatabase
     Dim attempts As Integer = 5
     While result.State <> ConnectionState.Open
       Try
-        result.Open()
+        SyncLock s_attachLock
+          result.Open()
+        End SyncLock
         Exit While
       Catch ex As Exception
         attempts -= 1
@@ -1534,7 +1542,9 @@ Class FireBirdDatabase
     ' The command is disposed before its connection is closed.
     If Not cmd Is Nothing Then cmd.Dispose()
     If Not cn Is Nothing Then
-      cn.Close()
+      SyncLock s_attachLock
+        cn.Close()
+      End SyncLock
       cn.Dispose()
     End If
   End Sub
