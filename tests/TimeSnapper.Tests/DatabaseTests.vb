@@ -64,7 +64,7 @@ Public Class DatabaseTests
 
     ''' <summary>
     ''' The day browser's score, the Options statistics and the search read on threads of their own
-    ''' while the capture writes; each call opens and closes its own connection.
+    ''' while the capture writes; each call opens and closes its own connection, some through a reader.
     ''' </summary>
     <Fact> Public Sub TwoThreadsUseTheDatabaseAtOnce()
         TestDb.Folder()
@@ -73,6 +73,7 @@ Public Class DatabaseTests
                                                While Now < until
                                                    Dim space As Long, count As Integer
                                                    Common.DB.CalculateSpace(space, count)
+                                                   Common.DB.GetFilterArray()
                                                End While
                                            End Sub) With {.IsBackground = True}
         Dim writer As New Threading.Thread(Sub()

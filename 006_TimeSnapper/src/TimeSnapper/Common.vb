@@ -41,7 +41,7 @@ Friend Module Common
     Friend Function MyLookup() As ILookup
         If Not MySettings.LookupIntegrationEnabled Then Return New LookupFireBird()
         If MySettings.LookupConnectionString = "" Then Return New LookupNull()
-        Return New LookupDB(MySettings.LookupConnectionString, MySettings.LookupDateFormat)
+        Return MyLookup(MySettings.LookupConnectionString, MySettings.LookupDateFormat)
     End Function
 
     Friend Function MyLookup(ByVal connectionString As String, ByVal dateFormat As String) As ILookup
@@ -186,12 +186,9 @@ Friend Module Common
     End Sub
 
     ''' <summary>
-    ''' Shows a progress window on the UI thread and returns it for a worker thread to drive.
+    ''' Shows a progress window and returns it for a worker thread to drive.
     ''' </summary>
     Public Function ShowProgressIndicator(ByVal title As String) As IProgressObserver
-        If Application.OpenForms.Count > 0 AndAlso Application.OpenForms(0).InvokeRequired Then
-            Return CType(Application.OpenForms(0).Invoke(New Func(Of String, IProgressObserver)(AddressOf ShowProgressIndicator), title), IProgressObserver)
-        End If
         Dim frm As New frmProgress
         frm.Text = title
         frm.Show()

@@ -73,8 +73,9 @@ Class FireBirdDatabase
   End Property
 
   ''' <summary>
-  ''' Opening and closing take turns across threads: the embedded Firebird 3 engine deadlocks when
-  ''' one thread attaches while another detaches the last connection of the same file.
+  ''' Opening and closing take turns across threads (NewConnection, CloseAndDispose, CloseReader):
+  ''' the embedded Firebird 3 engine deadlocks when one thread attaches while another detaches the
+  ''' last connection of the same file.
   ''' </summary>
   Private Shared ReadOnly s_attachLock As New Object
 
@@ -680,7 +681,7 @@ Class FireBirdDatabase
             result.Color = Color.FromArgb(.GetInt32(10))
           End With
         End If
-        dr.Close()
+        CloseReader(dr)
       Finally
         CloseAndDispose(c.Connection, c)
       End Try
@@ -783,7 +784,7 @@ Class FireBirdDatabase
       While dr.Read
         result.Add(dr(0))
       End While
-      dr.Close()
+      CloseReader(dr)
     Finally
       CloseAndDispose(c.Connection, c)
     End Try
@@ -800,7 +801,7 @@ Class FireBirdDatabase
       result.Name = CType(dr(0), String)
       result.Inclusive = CType(dr(1), Boolean)
       result.Conditions = CType(dr(2), String)
-      dr.Close()
+      CloseReader(dr)
     Finally
       CloseAndDispose(c.Connection, c)
     End Try
@@ -856,7 +857,7 @@ Class FireBirdDatabase
         eof = Not r.Read
       End While
     Finally
-      r.Close()
+      CloseReader(r)
       Log.WriteLine("DeleteTooOldSnapshots END")
       Dim da As New ArchivedEventArgs(allowedAge)
       Common.MySettings().NotifyPlugins(TimeSnapperEvent.Archived, da)
@@ -893,7 +894,7 @@ Class FireBirdDatabase
           eof = Not r.Read
         End While
       Finally
-        r.Close()
+        CloseReader(r)
         Log.WriteLine("DeleteSnapshots END")
       End Try
     End If
@@ -921,7 +922,7 @@ Class FireBirdDatabase
         eof = Not r.Read
       End While
     Finally
-      r.Close()
+      CloseReader(r)
       Log.WriteLine("DeleteTooOldSnapshots END")
       Dim da As New ArchivedEventArgs(allowedAge)
       Common.MySettings().NotifyPlugins(TimeSnapperEvent.Archived, da)
@@ -950,7 +951,7 @@ Class FireBirdDatabase
           eof = Not r.Read
         End While
       Finally
-        r.Close()
+        CloseReader(r)
         Log.WriteLine("DeleteSnapshots END")
       End Try
     End If
@@ -963,7 +964,7 @@ Class FireBirdDatabase
         TryDeleteImage(CInt(r(0)), r(1).ToString)
       Loop
     Finally
-      r.Close()
+      CloseReader(r)
     End Try
   End Sub
 
@@ -1408,10 +1409,8 @@ Class FireBirdDatabase
         Dim caption As String = CStr(dr(2))
         externalExcludes.AddWords(caption, total)
       End While
-      dr.Close()
-    Catch ex As Exception
-      dr.Close()
-      Throw
+    Finally
+      CloseReader(dr)
     End Try
 
     Return externalExcludes.GenerateList()
@@ -1443,7 +1442,7 @@ Class FireBirdDatabase
           Log.WriteException(ex, "Cannot add word to word cloud rules, word: {0}, wordType {1}", word, wordType)
         End Try
       End While
-      dr.Close()
+      CloseReader(dr)
     Catch ex As Exception
       CloseAndDispose(c.Connection, c)
       Log.WriteException(ex, "Exception adding word rules")
@@ -1547,6 +1546,16 @@ Class FireBirdDatabase
       End SyncLock
       cn.Dispose()
     End If
+  End Sub
+
+  ''' <summary>
+  ''' Closes a reader opened with CommandBehavior.CloseConnection, and so its connection, in turn
+  ''' with the other opens and closes.
+  ''' </summary>
+  Friend Sub CloseReader(ByVal dr As IDataReader)
+    SyncLock s_attachLock
+      dr.Close()
+    End SyncLock
   End Sub
 
   Public Function ExecuteScalar(Of T)(ByVal sql As String, ByVal valueIfDbNull As T) As T

@@ -70,7 +70,7 @@ Namespace TimeSnapper
                     If IsProductive(dr("PROGID"), dr("WEBPROGID"), Common.CStrNull(dr("PROGRAMCAPTION"), "")) = True Then productive += 1
                 End While
             Finally
-                dr.Close()
+                Common.DB.CloseReader(dr)
             End Try
 
             grade = If(total = 0, -1D, CDec(productive / total))

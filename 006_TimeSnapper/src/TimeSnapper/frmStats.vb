@@ -10,7 +10,7 @@ Namespace TimeSnapper
     ''' its parameters as a query (?ProgramID=..., ?Word=...) and runs the same report with them.
     ''' </summary>
     Class frmStats
-        Inherits Form
+        Inherits Controls.BaseForm
 
         Private lstReports As New ListBox With {.Location = New Point(8, 8), .Size = New Size(200, 130)}
         Private dtFrom As New DateTimePicker With {.Location = New Point(60, 146), .Width = 148, .Format = DateTimePickerFormat.Short}
@@ -94,7 +94,7 @@ Namespace TimeSnapper
         End Sub
 
         Private Sub lnkOpen_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkOpen.LinkClicked
-            Process.Start(m_htmlPath)
+            StartDefaultWebBrowser(m_htmlPath)
         End Sub
     End Class
 End Namespace

@@ -5,7 +5,7 @@ Namespace TimeSnapper
     ''' Shows examples of window titles and the productivity keywords that match them.
     ''' </summary>
     Class frmWindowTitleExamples
-        Inherits Form
+        Inherits Controls.BaseForm
 
         Sub New()
             Text = "Window Title Examples"
