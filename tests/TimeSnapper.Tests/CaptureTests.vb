@@ -3,9 +3,7 @@ Imports TimeSnapperPluginAPI
 
 Public Class CaptureTests
     <Fact> Public Sub ManualSnapshotSavesFileAndActivityRow()
-        TestDb.Folder()
-        Dim main As New frmMain
-        Common.MyMediator = New Mediator(main)
+        Dim main As frmMain = TestShots.NewMain()
         Dim before As Integer = Common.DB.GetActivity(Today, Today.AddDays(1)).Rows.Count
         main.TakeSnapshot(True)
         Dim rows As DataTable = Common.DB.GetActivity(Today, Today.AddDays(1))

@@ -144,11 +144,7 @@ Public Class DatabaseTests
         Try
             Using boxes As New MessageBoxWatcher(DialogResult.Yes), fresh As New FreshDatabase("/dbfolder:" & Path.Combine(root, "db"))
                 ' The images are read on a worker thread that reports to the progress window.
-                Dim until As Date = Now.AddSeconds(30)
-                Do
-                    Application.DoEvents()
-                    Threading.Thread.Sleep(20)
-                Loop While Now < until AndAlso Application.OpenForms.Cast(Of Form).Any(Function(f) f.Text = "Importing Images")
+                TestShots.Pump(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Text = "Importing Images"), 30000)
                 Assert.Single(boxes.Shown)
                 Assert.Equal(shots, Common.MySettings.Path)
                 Assert.Equal(17, Common.MySettings.Interval)

@@ -70,8 +70,7 @@ Public Class FilterAndPrivacyTests
         Dim skipSame As Boolean = Common.MySettings.SkipSnapshotIfChecksumSame
         Dim alsoIdle As Boolean = Common.MySettings.TakeSnapshotAlsoWhenIdle
         Common.DB.SetFilter(Nothing, New Filter With {.Name = "t1 everything", .Inclusive = False, .Conditions = "*"})
-        Dim main As New frmMain
-        Common.MyMediator = New Mediator(main)
+        Dim main As frmMain = TestShots.NewMain()
         Dim marker As Form = ShowMarker()
         Try
             Common.MySettings.SkipSnapshotIfChecksumSame = False
@@ -98,8 +97,7 @@ Public Class FilterAndPrivacyTests
     <Fact> Public Sub ProtectedShotIsUnreadableOnDiskAndOpensOnlyWithItsPassword()
         TestDb.Folder()
         Dim skipSame As Boolean = Common.MySettings.SkipSnapshotIfChecksumSame
-        Dim main As New frmMain
-        Common.MyMediator = New Mediator(main)
+        Dim main As frmMain = TestShots.NewMain()
         Dim marker As Form = ShowMarker()
         Try
             Common.MySettings.SkipSnapshotIfChecksumSame = False

@@ -3,7 +3,6 @@ Imports System.Drawing.Imaging
 Imports System.IO
 Imports System.Linq
 Imports System.Text
-Imports System.Threading
 Imports System.Windows.Forms
 Imports TimeSnapper
 Imports TimeSnapperPluginAPI
@@ -28,8 +27,7 @@ Public Class PluginTests
         Dim started As String = Now.ToString("yyyy-MM-dd HH:mm:ss")
         Dim interval As Integer = Common.MySettings.Interval
         Dim services As New PluginServices
-        Dim main As New frmMain
-        Common.MyMediator = New Mediator(main)
+        Dim main As frmMain = TestShots.NewMain()
         Try
             Common.MySettings.Interval = 3600
             Common.MyMediator.StartMonitoring()
@@ -41,11 +39,7 @@ Public Class PluginTests
                 Assert.Single(names, "Animated Gif Creator")
                 Assert.Single(names, "Opening Hours")
 
-                Dim until As Date = Now.AddSeconds(40)
-                While main.IsMonitoring AndAlso Now < until
-                    Application.DoEvents()
-                    Thread.Sleep(50)
-                End While
+                TestShots.Pump(Function() Not main.IsMonitoring, 40000)
             End Using
             Assert.False(main.IsMonitoring, "monitoring still on after the Opening Hours timer's tick")
             Dim logged As Boolean = Directory.GetFiles(logFolder, "TimeSnapper*.log").SelectMany(Function(f) File.ReadAllLines(f)).Any(
@@ -102,9 +96,7 @@ Public Class PluginTests
     End Sub
 
     <Fact> Public Sub WindowsServicesOpenTheScreensAPluginAsksFor()
-        TestDb.Folder()
-        Dim main As New frmMain
-        Common.MyMediator = New Mediator(main)
+        Dim main As frmMain = TestShots.NewMain()
         Dim before As New List(Of Form)(Application.OpenForms.Cast(Of Form))
         Dim windows As IWindowsServices = New PluginServices().WindowsServices
         ' Options and the auto-popup settings are modal: their own loop runs this timer, which closes them.
@@ -150,11 +142,7 @@ Public Class PluginTests
         Dim progress As Form = Application.OpenForms.Cast(Of Form).Except(before).SingleOrDefault
         If progress Is Nothing Then Return "no progress window"
         If cancel Then progress.Controls.OfType(Of Button).Single(Function(b) b.Text = "&Cancel").PerformClick()
-        Dim until As Date = Now.AddSeconds(30)
-        While Not progress.IsDisposed AndAlso Now < until
-            Application.DoEvents()
-            Thread.Sleep(20)
-        End While
+        TestShots.Pump(Function() progress.IsDisposed, 30000)
         Return If(progress.IsDisposed, Nothing, "the progress window stayed open")
     End Function
 
