@@ -150,6 +150,26 @@ Public Class DayBrowserTests
         End Try
     End Sub
 
+    <Fact> Public Sub ScoreIsShownByTheUIThreadEachTimeTheBrowserOpens()
+        Dim main As frmMain = TestShots.NewMain()
+        Dim shots As Activity() = RecordDay(Today.AddDays(-1005))
+        Common.MySettings.DayBrowserShowScore = True
+        Try
+            For i As Integer = 1 To 5
+                Common.MyMediator.ShowBrowseDayForm(shots(0).SnapDate)
+                Dim frm As frmBrowser2 = TestShots.OpenForm(Of frmBrowser2)()
+                TestShots.Pump(Function() frm.lblScore.Visible AndAlso frm.lblScore.Text <> "")
+                Assert.Matches("^(\d+%|N/A)$", frm.lblScore.Text)
+                Assert.False(frm.picSpinner.Visible)
+                Assert.False(frm.lblScore.InvokeRequired, "the score label's window was made off the UI thread")
+                frm.Close()
+            Next
+        Finally
+            Common.MySettings.DayBrowserShowScore = False
+            main.Dispose()
+        End Try
+    End Sub
+
     <Fact> Public Sub TimeBarCrawlsBackToTheFirstShowablePoint()
         Dim bar As New TimeSnapper.Controls.TimeBar
         Dim t As Date = Today.AddHours(9)

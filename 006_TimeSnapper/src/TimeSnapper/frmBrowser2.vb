@@ -1263,10 +1263,13 @@ Friend Class frmBrowser2
             ' The result is dropped if the user moved to another day while the grade was being
             ' worked out.
             If stuff.Day = m_selectedDay.Date Then
-                ' Invoke needs the label's window handle. A callback that arrives before the form
-                ' is shown waits half a second for it.
-                If Not Me.lblScore.IsHandleCreated Then
+                ' Invoke goes through the form, which passes it to the UI thread once its window
+                ' is made there (InvokeRequired). A callback that arrives before that waits half a
+                ' second; one that still finds no window is dropped, as Invoke refuses it on .NET
+                ' (Load works the score out again).
+                If Not Me.InvokeRequired Then
                     System.Threading.Thread.Sleep(500)
+                    If Not Me.InvokeRequired Then Return
                 End If
                 Dim text As String
                 ' A grade of -1 is shown as N/A. Otherwise the fraction becomes a percentage, e.g.
@@ -1276,7 +1279,7 @@ Friend Class frmBrowser2
                 Else
                     text = String.Format("{0}%", Math.Round(stuff.Grade * 100, 0))
                 End If
-                lblScore.Invoke(New GradeDelegate(AddressOf SetGrade), text)
+                Me.Invoke(New GradeDelegate(AddressOf SetGrade), text)
                 ' The time points are rebuilt once the scorecard is ready. MaintainSelection keeps
                 ' that rebuild from moving the current position.
                 timebar.MaintainSelection = True
