@@ -112,6 +112,28 @@ Public Class FlagTests
         main.Dispose()
     End Sub
 
+    <Fact> Public Sub NewFlagOnACapturedShotInAFlaggedMinuteOpensThatFlag()
+        Dim main As frmMain = TestShots.NewMain()
+        main.TakeSnapshot(True)
+        Dim rows As DataTable = Common.DB.GetActivity(Today, Today.AddDays(1))
+        Dim taken As Date = CDate(rows.Rows(rows.Rows.Count - 1)("SNAPDATE"))
+        Dim minute As Date = taken.Date.AddHours(taken.Hour).AddMinutes(taken.Minute)
+        Common.DB.SetFlag(New Flag With {.FlagDate = minute, .FlagType = "TASK", .Comment = "design notes"})
+        Common.MySettings.DayBrowserShowScore = False
+        Common.MyMediator.ShowBrowseDayForm(taken)
+        Dim frm As frmBrowser2 = TestShots.OpenForm(Of frmBrowser2)()
+        Dim shown As String = Nothing
+        TestShots.WhileModal(Sub() frm.miTbNewFlag.PerformClick(),
+                             Sub(dlg)
+                                 shown = DirectCast(dlg, frmFlagInfo).txtComment.Text
+                                 DirectCast(dlg, frmFlagInfo).btnOk.PerformClick()
+                             End Sub)
+        frm.Close()
+        main.Dispose()
+        Assert.Equal("design notes", shown)
+        Assert.Equal(1, Common.DB.GetFlags(minute, minute.AddMinutes(1)).Rows.Count)
+    End Sub
+
     <Fact> Public Sub PluginCanCancelSavingAFlag()
         Dim main As frmMain = TestShots.NewMain()
         FlagTestPlugin.Register()
