@@ -1,6 +1,6 @@
 Namespace TimeSnapper
 ''' <summary>
-''' The start: switches, database, plugins, the trial check, then the main window.
+''' The start: switches, database, the trial check, plugins, then the main window.
 ''' </summary>
 Friend Module Program
 
@@ -17,7 +17,6 @@ Friend Module Program
 
         Dim mainForm As New frmMain
         MyMediator = New Mediator(mainForm)
-        MySettings.LoadPlugins()
 
         ' An expired trial ends the program unless a licence was activated from the dialog.
         If Not MySettings.ActiveLicense Then
@@ -28,6 +27,7 @@ Friend Module Program
             End If
         End If
 
+        MySettings.LoadPlugins()
         Application.Run(mainForm)
         MyMediator.Dispose()
     End Sub
