@@ -65,6 +65,30 @@ Public Class FilterAndPrivacyTests
         End Using
     End Sub
 
+    <Fact> Public Sub FilterDialogsLeftToTheFinalizerLeaveTheirOwnersAFontToLayOutWith()
+        TestDb.Folder()
+        Dim fonts As WeakReference() = LeaveOwnedFilterDialogs(10)
+        For i As Integer = 1 To 3
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+        Next
+        Assert.All(fonts, Sub(f) Assert.True(f.IsAlive, "an owner's font was finalized with it"))
+    End Sub
+
+    ''' <summary>
+    ''' Filter dialogs nobody disposes, each owned by another, as ShowDialog owns a dialog by the
+    ''' window in front. Mono's finalizer detaches each from its owner, which lays the owner out
+    ''' with its font. Returns the owners' fonts.
+    ''' </summary>
+    <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
+    Private Shared Function LeaveOwnedFilterDialogs(count As Integer) As WeakReference()
+        Return Enumerable.Range(1, count).Select(Function(i)
+                                                     Dim dialog As New frmFilterProperties(Nothing)
+                                                     dialog.Owner = New frmFilterProperties(Nothing)
+                                                     Return New WeakReference(dialog.Owner.Font)
+                                                 End Function).ToArray
+    End Function
+
     <Fact> Public Sub CaptureSkipsWhatTheActiveFilterExcludesButNotAManualShot()
         TestDb.Folder()
         Dim skipSame As Boolean = Common.MySettings.SkipSnapshotIfChecksumSame
