@@ -127,7 +127,10 @@ Public Class FilterAndPrivacyTests
             Common.MySettings.SkipSnapshotIfChecksumSame = False
             main.TakeSnapshot(True)
             Dim plain As DataRow = LastShotToday()
+            ' Options stores the protection before the passwords are found to match.
             Common.MySettings.ProtectScreenshots = True
+            main.TakeSnapshot(True)
+            Dim noPassword As DataRow = LastShotToday()
             Common.MySettings.ProtectionPassword = "Pa55word"
             main.TakeSnapshot(True)
             Dim secured As DataRow = LastShotToday()
@@ -145,10 +148,12 @@ Public Class FilterAndPrivacyTests
             Assert.True(passwords.AddEnteredPassword(pwdId, "Pa55word"))
             Assert.Equal("Pa55word", passwords.GetPassword(pwdId))
 
-            Assert.Equal(0, Common.CIntNull(plain("PwdId"), 0))
-            Using bmp As New Bitmap(CStr(plain("Filename")))
-                Assert.True(bmp.Width > 0)
-            End Using
+            For Each row As DataRow In {plain, noPassword}
+                Assert.Equal(0, Common.CIntNull(row("PwdId"), 0))
+                Using bmp As New Bitmap(CStr(row("Filename")))
+                    Assert.True(bmp.Width > 0)
+                End Using
+            Next
         Finally
             Common.MySettings.ProtectScreenshots = False
             Common.MySettings.SkipSnapshotIfChecksumSame = skipSame
