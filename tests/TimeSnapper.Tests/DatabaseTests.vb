@@ -143,8 +143,12 @@ Public Class DatabaseTests
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(root, "config"))
         Try
             Using boxes As New MessageBoxWatcher(DialogResult.Yes), fresh As New FreshDatabase("/dbfolder:" & Path.Combine(root, "db"))
-                ' The images are read on a worker thread that reports to the progress window.
-                TestShots.Pump(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Text = "Importing Images"), 30000)
+                ' The images are read on a worker thread that reports to the progress window, which
+                ' closes while the start has the trial dialog open.
+                Dim importing As Func(Of Boolean) = Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Text = "Importing Images")
+                Dim waited As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew
+                TestShots.WhileModal(Sub() Call (New Form).ShowDialog(), Sub(trial) If Not importing() OrElse waited.ElapsedMilliseconds > 30000 Then trial.Close())
+                Assert.False(importing())
                 Assert.Single(boxes.Shown)
                 Assert.Equal(shots, Common.MySettings.Path)
                 Assert.Equal(17, Common.MySettings.Interval)

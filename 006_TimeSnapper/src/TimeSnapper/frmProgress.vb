@@ -70,6 +70,9 @@ Public Class frmProgress
         Else
             Application.DoEvents()
             MyBase.Close()
+            ' Mono refuses Close while another window is modal (the trial dialog during an import);
+            ' Dispose closes the window there too, and does nothing once Close has disposed it.
+            Dispose()
         End If
     End Sub
     Private Sub SetText(ByVal text As String) Implements IProgressObserver.SetText
