@@ -14,4 +14,25 @@ Public Class BaseForm
 		Me.Font = s_font
 	End Sub
 
+	''' <summary>
+	''' Mono scales a form laid out with the older AutoScaleBaseSize by this font's size as it is
+	''' first shown. Its TabControls size their pages before the pages' controls are scaled, and
+	''' anchored controls would follow the wider page first and then be scaled again; the pages
+	''' hold their layout until the scaling is done.
+	''' </summary>
+	Protected Overrides Sub OnCreateControl()
+		Dim pages As TabPage() = TabPagesIn(Me).ToArray
+		For Each page As TabPage In pages
+			page.SuspendLayout()
+		Next
+		MyBase.OnCreateControl()
+		For Each page As TabPage In pages
+			page.ResumeLayout()
+		Next
+	End Sub
+
+	Private Shared Function TabPagesIn(ByVal parent As Control) As IEnumerable(Of TabPage)
+		Return parent.Controls.OfType(Of TabPage).Concat(parent.Controls.Cast(Of Control).SelectMany(Function(c) TabPagesIn(c)))
+	End Function
+
 End Class

@@ -28,4 +28,18 @@ Public Class ScorecardTests
         Common.DB.DeleteClassificationByProgId(editorId)
         Common.DB.DeleteClassification(CInt(Common.DB.GetKeywords.Select("keywords = 'sprint-planning'")(0)("id")))
     End Sub
+
+    <Fact> Public Sub WizardProgramAndKeywordPagesKeepTheirControlsInsideTheWindow()
+        TestDb.Folder()
+        Using wizard As New frmScoreCardWizard
+            wizard.Show()
+            For Each page As Windows.Forms.TabPage In {wizard.TabPage2, wizard.TabPage3}
+                wizard.TabControl1.SelectedTab = page
+                Assert.True(page.Right <= wizard.ClientSize.Width, page.Name & " is wider than the window")
+                For Each c As Windows.Forms.Control In page.Controls
+                    Assert.True(c.Right <= page.ClientSize.Width, c.Name & " lies outside " & page.Name)
+                Next
+            Next
+        End Using
+    End Sub
 End Class
