@@ -4,7 +4,7 @@
 ''' parent scrolls. ZoomToFit draws it to fit the visible area instead.
 ''' </summary>
 Public Class PictureBoxEx
-	Inherits PictureBox
+	Inherits UnbufferedPictureBox
 
 	Private m_zoomFactor As Double = 1
 	Private m_zoomToFit As Boolean = False

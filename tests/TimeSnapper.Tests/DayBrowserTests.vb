@@ -42,6 +42,18 @@ Friend Module TestShots
         Loop While sw.ElapsedMilliseconds < timeoutMs
     End Sub
 
+    ''' <summary>
+    ''' The colour the screen shows at a point of a control, once its window has painted.
+    ''' </summary>
+    Public Function ScreenColor(c As Control, p As Point) As Color
+        c.FindForm.BringToFront()
+        Pump(Function() False, 500)
+        Using grab As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(grab)
+            g.CopyFromScreen(c.PointToScreen(p), Point.Empty, New Size(1, 1))
+            Return grab.GetPixel(0, 0)
+        End Using
+    End Function
+
     Public Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().LastOrDefault()
     End Function
@@ -166,6 +178,23 @@ Public Class DayBrowserTests
             Next
         Finally
             Common.MySettings.DayBrowserShowScore = False
+            main.Dispose()
+        End Try
+    End Sub
+
+    <Fact> Public Sub BrowserDrawsTheShotAsTheCaptureSavesItOnTheScreen()
+        Dim main As frmMain = TestShots.NewMain()
+        Dim shot As Activity = TestShots.Add(Today.AddDays(-1006).AddHours(9), "tsbrowse", "yellow page")
+        ' A screen-sized 24bpp image, as the capture saves one.
+        Using bmp As New Bitmap(1280, 1024, Imaging.PixelFormat.Format24bppRgb), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.Yellow)
+            bmp.Save(shot.Filename, Imaging.ImageFormat.Png)
+        End Using
+        Dim frm As frmBrowser2 = OpenBrowser(shot.SnapDate)
+        Try
+            Assert.Equal(Color.Yellow.ToArgb, TestShots.ScreenColor(frm.pbScreenshot, New Point(5, 5)).ToArgb)
+        Finally
+            frm.Close()
             main.Dispose()
         End Try
     End Sub

@@ -17,6 +17,24 @@ Public Class OptionsTests
         main.Dispose()
     End Sub
 
+    <Fact> Public Sub ImageQualityPreviewShowsTheTestShotOnTheScreen()
+        Dim main As frmMain = TestShots.NewMain()
+        Dim started As Boolean, seen, shown As Integer
+        TestShots.WhileModal(Sub() Common.MyMediator.ShowOptionsForm(Mediator.eOptionsTabPage.tabProxy),
+                             Sub(frm)
+                                 ' Making the preview and reading the screen let this timer tick again.
+                                 If started Then Return
+                                 started = True
+                                 Dim options As frmOptions = DirectCast(frm, frmOptions)
+                                 options.tabOptions.SelectedTab = options.tabImageQuality
+                                 shown = DirectCast(options.pbPreview.Image, Drawing.Bitmap).GetPixel(5, 5).ToArgb
+                                 seen = TestShots.ScreenColor(options.pbPreview, New Drawing.Point(5, 5)).ToArgb
+                                 frm.Close()
+                             End Sub)
+        Assert.Equal(shown, seen)
+        main.Dispose()
+    End Sub
+
     ''' <summary>
     ''' Shots older and newer than the limit; the old pinned one stays.
     ''' </summary>

@@ -138,7 +138,7 @@ Partial Class frmOptions
         Me.rbScreen3 = New System.Windows.Forms.RadioButton
         Me.lblEstimatedSize = New System.Windows.Forms.GroupBox
         Me.Panel1 = New System.Windows.Forms.Panel
-        Me.pbPreview = New System.Windows.Forms.PictureBox
+        Me.pbPreview = New TimeSnapper.Controls.UnbufferedPictureBox
         Me.tabAutoCleanup = New System.Windows.Forms.TabPage
         Me.Panel2 = New System.Windows.Forms.Panel
         Me.lblArchiveFolder_OptionalNote = New System.Windows.Forms.Label

@@ -91,7 +91,7 @@ Partial Friend Class frmOptions
 
     Private Sub OpenPreviewWindow(ByVal img As Image)
         Dim f As New Form
-        Dim pb As New PictureBox
+        Dim pb As New Controls.UnbufferedPictureBox
         Dim p As New Panel
         Dim btnPreviewOk As New Button
 
