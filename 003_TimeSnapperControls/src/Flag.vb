@@ -44,11 +44,12 @@ Public Class Flag
 		End If
 
 		' Width / 2 is floating division, 4.0 for Width 8, so the circle spans X-4 to X+4; the
-		' fill is drawn after the outline.
-		g.DrawEllipse(p, _
-		  New Rectangle(X - (Width / 2), Y - (Width / 2), Width - 1, Width - 1))
+		' outline is drawn over the fill.
 		g.FillEllipse(b, _
 					  New Rectangle(X - (Width / 2), Y - (Width / 2), Width, Width))
+		b.Dispose()
+		g.DrawEllipse(p, _
+		  New Rectangle(X - (Width / 2), Y - (Width / 2), Width - 1, Width - 1))
 
 		' Records the state last drawn; HitTest does not read it.
 		Me.Hovered = hovered

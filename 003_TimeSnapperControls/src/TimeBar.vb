@@ -225,6 +225,8 @@ Partial Public Class TimeBar
                 SecondaryGradientBrush = Nothing
         End Select
         DrawIntervalsProtected(g, m_busyIntervals, m_nowShowing, PrimaryGradientBrush, SecondaryGradientBrush)
+        PrimaryGradientBrush.Dispose()
+        If SecondaryGradientBrush IsNot Nothing Then SecondaryGradientBrush.Dispose()
 
         g.Restore(state)
 
@@ -273,6 +275,7 @@ Partial Public Class TimeBar
             vpointerPen.EndCap = LineCap.ArrowAnchor
 
             g.DrawLine(vpointerPen, dX, -20, dX, -15)
+            vpointerPen.Dispose()
 
             If Me.Focused Then
                 'draw bottom part
@@ -280,6 +283,7 @@ Partial Public Class TimeBar
                 Dim ellipsePen As New Pen(Color.Black, 2)
                 ellipsePen.DashStyle = DashStyle.Dot
                 g.DrawRectangle(ellipsePen, dX - ThePointerWidth - ThePointerHeight, -16 + ellipseHeight, ThePointerWidth * 4, -15)
+                ellipsePen.Dispose()
 
             End If
 
@@ -390,6 +394,7 @@ Partial Public Class TimeBar
     End Function
 
     Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
+        MyBase.OnResize(e)
         Me.Invalidate()
     End Sub
 
@@ -526,7 +531,7 @@ Partial Public Class TimeBar
         If m_nowShowing = DisplayMode.IgnoreProductivity OrElse m_nowShowing = DisplayMode.ShowProductiviteAndUnproductive Then
             Return True
         End If
-        If index = -1 Then
+        If index < 0 Then
             Return True
         End If
 
@@ -570,12 +575,14 @@ Partial Public Class TimeBar
 
     ''' <summary>
     ''' Walks from indexToSeek in the direction of crawlToSeek until CanShow accepts an index,
-    ''' wrapping at either end. It then forces SelectedIndexChanged even when the index is
-    ''' unchanged.
+    ''' wrapping at either end; if no point is showable it stops back at indexToSeek. It then
+    ''' forces SelectedIndexChanged even when the index is unchanged.
     ''' </summary>
     Public Function SeekAtIndex(ByVal indexToSeek As Integer, ByVal crawlToSeek As Integer) As Integer
-        While Not CanShow(indexToSeek)
+        Dim steps As Integer = 0
+        While Not CanShow(indexToSeek) AndAlso steps < Me.m_points.Count
             indexToSeek = indexToSeek + crawlToSeek
+            steps = steps + 1
 
             If crawlToSeek > 0 And indexToSeek >= Me.m_points.Count Then
                 indexToSeek = 0
@@ -598,7 +605,10 @@ Partial Public Class TimeBar
     Public ReadOnly Property SelectedActivityCount() As Integer
         Get
             ' Inclusive count of points between anchor and selection. Example: anchor 2 and
-            ' selection 5 give 4.
+            ' selection 5 give 4. Without an anchor the single selected point counts.
+            If m_selectionStart = -1 Then
+                Return 1
+            End If
             Return Math.Abs(m_selectedIndex - m_selectionStart) + 1
         End Get
     End Property
@@ -676,7 +686,7 @@ Partial Public Class TimeBar
             Else
                 Me.SetStyle(ControlStyles.Selectable, True)
 
-                If Not m_maintainSelection Then
+                If Not m_maintainSelection OrElse m_selectedIndex < 0 Then
                     m_selectedIndex = 0
                 End If
             End If
@@ -1128,14 +1138,14 @@ Partial Public Class TimeBar
     End Function
 
     Protected Overrides Sub OnGotFocus(ByVal e As System.EventArgs)
-
+        MyBase.OnGotFocus(e)
         focusTimer.Start()
         m_emphasizeFocus = True
         RefreshPositionIndicator()
     End Sub
 
     Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
-
+        MyBase.OnLostFocus(e)
         focusTimer.Stop()
         m_emphasizeFocus = False
         ' A disabled control skips the repaint of its pointer when losing focus.

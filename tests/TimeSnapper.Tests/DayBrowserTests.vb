@@ -209,4 +209,29 @@ Public Class DayBrowserTests
         Assert.Equal(2, bar.NextImage())
         bar.Dispose()
     End Sub
+
+    <Fact> Public Sub TimeBarKeysAndNewPointsLeaveTheSelectionOnAPoint()
+        Dim bar As New TimeSnapper.Controls.TimeBar
+        Dim t As Date = Today.AddHours(9)
+        ' Page Up from the third point goes before the first and stops on it.
+        bar.TimePoints = New SortedList(Of Date, Boolean?) From {{t, True}, {t.AddMinutes(1), False}, {t.AddMinutes(2), True}}
+        bar.ShowProductivity(TimeSnapper.Controls.TimeBar.DisplayMode.ShowProductiveOnly)
+        bar.LastImage()
+        Assert.True(bar.ProcessManualMovement(Keys.PageUp))
+        Assert.Equal(0, bar.SelectedIndex)
+
+        ' With no productive point the arrow key ends on the next point.
+        bar.TimePoints = New SortedList(Of Date, Boolean?) From {{t, False}, {t.AddMinutes(1), False}}
+        bar.ShowProductivity(TimeSnapper.Controls.TimeBar.DisplayMode.ShowProductiveOnly)
+        Dim seek As Threading.Tasks.Task = Threading.Tasks.Task.Run(Sub() bar.ProcessManualMovement(Keys.Right))
+        Assert.True(seek.Wait(5000), "the Right key did not return")
+        Assert.Equal(1, bar.SelectedIndex)
+
+        ' A day with no shots, then shots, both kept by MaintainSelection (Ctrl+F5).
+        bar.MaintainSelection = True
+        bar.TimePoints = New SortedList(Of Date, Boolean?)
+        bar.TimePoints = New SortedList(Of Date, Boolean?) From {{t, True}, {t.AddMinutes(1), False}}
+        Assert.Equal(t, bar.SelectedTime)
+        bar.Dispose()
+    End Sub
 End Class
