@@ -32,9 +32,7 @@ Public Class Common
             'Strip off leading www.
             url = url.Substring(4)
         End If
-        ' The search begins at index 3, so a slash in the first three characters does not end
-        ' the host.
-        Dim [end] As Integer = url.IndexOf("/", 3)
+        Dim [end] As Integer = url.IndexOf("/")
         If [end] > 0 Then
             'Truncate at first forward slash (discarding path)
             url = url.Substring(0, [end])
