@@ -98,10 +98,14 @@ namespace SamplePlugins
         private void timer_Elapsed(object sender, EventArgs e)
         {
             // Configure can set equal times after the timer already runs; StartTimer then returns
-            // without stopping it, so this tick clears m_closed without restarting monitoring.
+            // without stopping it, so this tick reopens monitoring if it was closed.
             if (m_openFrom == m_openTo)
             {
                 // No need to keep checking if the opening hours are erroneous.
+                if (m_closed)
+                {
+                    m_services.StartMonitoring();
+                }
                 m_closed = false;
                 return;
             }

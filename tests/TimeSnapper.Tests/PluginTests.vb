@@ -45,6 +45,18 @@ Public Class PluginTests
             Dim logged As Boolean = Directory.GetFiles(logFolder, "TimeSnapper*.log").SelectMany(Function(f) File.ReadAllLines(f)).Any(
                 Function(l) l.Contains("Plugin Log:OpeningHoursPlugin: Closing down for today") AndAlso String.CompareOrdinal(l.Substring(1, 19), started) >= 0)
             Assert.True(logged, "the log does not say the plugin closed")
+
+            ' Equal hours set in its dialog mean open all day: the next tick starts monitoring again.
+            Dim openingHours As ITimeSnapperPlugin = Common.MySettings.Plugins.Single(Function(x) x.FriendlyName = "Opening Hours")
+            TestShots.WhileModal(Sub() openingHours.Configure(),
+                                 Sub(f)
+                                     For Each picker As TimeSnapper.Controls.TimePicker In f.Controls.OfType(Of TimeSnapper.Controls.TimePicker)()
+                                         picker.SetTimeFromInteger(9 * 60)
+                                     Next
+                                     DirectCast(f.AcceptButton, Button).PerformClick()
+                                 End Sub)
+            TestShots.Pump(Function() main.IsMonitoring, 40000)
+            Assert.True(main.IsMonitoring, "monitoring still off after open all day was set")
         Finally
             ' Open all day: equal hours start no timer and calm the one running.
             services.SettingsServices.SetPropertyValue(OpenFrom, "0")
@@ -55,6 +67,12 @@ Public Class PluginTests
             Common.MySettings.Interval = interval
             main.Dispose()
         End Try
+    End Sub
+
+    <Fact> Public Sub DomainOfAUrlEndsAtItsFirstSlash()
+        Assert.Equal("ab", TimeSnapperPluginAPI.Common.GetDomainName("http://ab"))
+        Assert.Equal("ab", TimeSnapperPluginAPI.Common.GetDomainName("https://www.ab/page"))
+        Assert.Equal("example.com", TimeSnapperPluginAPI.Common.GetDomainName("http://www.example.com/page?q=1"))
     End Sub
 
     <Fact> Public Sub AnimatedGifMenuItemWritesAFramePerSelectedShotWithTheSetDelayAndLoopAndCancelWritesNone()
