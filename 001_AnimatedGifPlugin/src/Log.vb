@@ -15,9 +15,9 @@ Friend Class Log
     Private Shared maxLogFileSize As Int32 = 100000
     Public Shared Sub WriteException(ByRef exception As Exception, ByVal message As String)
         Dim sb As New System.Text.StringBuilder
-        ' The built text is never written. Only exception.ToString reaches the log.
+        ' The built text is never written; the caller's message and exception.ToString are.
         sb.AppendFormat("EXCEPTION! Type: " + exception.GetType.ToString + "; MESSAGE:" + exception.Message + ";ToString:" + exception.ToString)
-        WriteLine(exception.ToString)
+        WriteLine(message + vbCrLf + exception.ToString)
     End Sub
     Public Shared Sub WriteLine(ByVal text As String)
         ' Continuation lines are indented, so each entry stays under its own timestamp.

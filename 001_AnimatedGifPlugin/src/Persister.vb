@@ -67,10 +67,10 @@ Public Module Persister
             ' A missing binary file returns Nothing, while a missing XML file returns the default
             ' object that was passed in.
             If File.Exists(fileName) Then
-                Dim stream As Stream = File.OpenRead(fileName)
-                Dim formatter As New BinaryFormatter
-                o = formatter.Deserialize(stream)
-                stream.Close()
+                Using stream As Stream = File.OpenRead(fileName)
+                    Dim formatter As New BinaryFormatter
+                    o = formatter.Deserialize(stream)
+                End Using
                 Return o
             End If
         End If
@@ -83,10 +83,10 @@ Public Module Persister
         If asXml Then
             ObjToXml(fileName, o)
         Else
-            Dim stream As Stream = File.Create(fileName)
-            Dim formatter As New BinaryFormatter
-            formatter.Serialize(stream, o)
-            stream.Close()
+            Using stream As Stream = File.Create(fileName)
+                Dim formatter As New BinaryFormatter
+                formatter.Serialize(stream, o)
+            End Using
         End If
     End Sub
 

@@ -157,9 +157,10 @@ Public Class frmConfig
     Private Function GetEmbeddedIcon(ByVal filename As String) As Icon
         ' The resource name is the namespace prefix plus the file name. If the resource is missing
         ' this throws, and frmConfig_Load catches it so the form still shows.
-        Dim img As Image = Image.FromStream(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("AnimatedGifPlugin." & filename))
-        Dim bmp As Bitmap = img
-        Return Icon.FromHandle(bmp.GetHicon)
+        Using stream As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("AnimatedGifPlugin." & filename), img As Image = Image.FromStream(stream)
+            Dim bmp As Bitmap = img
+            Return Icon.FromHandle(bmp.GetHicon)
+        End Using
     End Function
 #End Region 'Icon loading
 
