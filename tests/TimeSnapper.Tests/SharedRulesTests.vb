@@ -135,6 +135,25 @@ Public Class SharedRulesTests
         End Try
     End Sub
 
+    <Fact> Public Sub PluginMenuEventForAMenuWithoutPluginItemsDoesNothing()
+        TestDb.Folder()
+        ' The Animated Gif Creator adds items to the time bar and activity browser menus only.
+        Common.MySettings.LoadPluginFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Plugins", "AnimatedGifPlugin.dll"))
+        Assert.Null(Common.MySettings.GetMenuHandlers(TimeSnapperPluginAPI.TimeSnapperMenu.DayBrowserContext))
+        Common.MySettings.NotifyPlugins(TimeSnapperPluginAPI.TimeSnapperMenu.DayBrowserContext, TimeSnapperPluginAPI.MenuAction.Popup, Nothing, EventArgs.Empty)
+    End Sub
+
+    <Fact> Public Sub LookupFieldWhoseOwnRedirectIsUnsetTakesItsOwnFieldName()
+        Dim tfi As New TextFieldInfo
+        tfi.AddRedirectField(1, "CLIENT")
+        tfi.AddRedirectField(2, Nothing)
+        ' The self entry, as GetTextFieldInfo adds it last.
+        tfi.AddRedirectField(2, "PROJECT")
+        tfi.AddRedirectField(1, "OTHER")
+        Assert.Equal("CLIENT", tfi(1))
+        Assert.Equal("PROJECT", tfi(2))
+    End Sub
+
     <Fact> Public Sub CommandLineSwitchesReadAFolderWithSpacesAndServerEitherWay()
         TestDb.Folder()
         Dim folder As String = CommandLineSwitches.DbFolder

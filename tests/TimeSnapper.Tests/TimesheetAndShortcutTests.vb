@@ -17,6 +17,15 @@ Public Class TimesheetAndShortcutTests
         Assert.Equal({"design", "lunch"}, sheet.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Comment"))))
         Assert.Equal(0, New TimeSheet().GenerateTimeSheet(day.AddDays(-1)).Rows.Count)
 
+        ' The idle span from an end of day to the next flag is no slot.
+        Dim later As Date = day.AddDays(-2)
+        For Each f As String() In {({"TASK", "9:00"}), ({"EOD", "12:00"}), ({"TASK", "13:00"}), ({"EOD", "14:00"})}
+            flags.SaveFlag(New Flag With {.FlagType = f(0), .FlagDate = later.Add(TimeSpan.Parse(f(1)))})
+        Next
+        Dim split As DataTable = New TimeSheet().GenerateTimeSheet(later)
+        Assert.Equal({"TASK", "TASK"}, split.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("FlagType"))))
+        Assert.Equal({3.0, 1.0}, split.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("Hours"))))
+
         Dim services As IServices = New PluginServices
         services.WindowsServices.ShowForm(eForm.Timesheet)
         Dim frm As frmTimeSheet = TestShots.OpenForm(Of frmTimeSheet)()

@@ -1234,7 +1234,7 @@ Namespace TimeSnapper
         End Function
 
         Public Sub NotifyPlugins(ByVal tsMenu As TimeSnapperMenu, ByVal menuAction As MenuAction, ByVal sender As Object, ByVal e As EventArgs)
-            If ((m_PluginMenuHandlers IsNot Nothing) AndAlso (Not m_PluginMenuHandlers(tsMenu) Is Nothing)) Then
+            If ((m_PluginMenuHandlers IsNot Nothing) AndAlso (m_PluginMenuHandlers.ContainsKey(tsMenu))) Then
                 Dim pluginEventHandlers As Dictionary(Of ITimeSnapperPlugin, List(Of TimeSnapperMenuItem)) = m_PluginMenuHandlers(tsMenu)
                 If ((pluginEventHandlers IsNot Nothing) AndAlso (pluginEventHandlers.Count > 0)) Then
                     For Each PluginAndItems As KeyValuePair(Of ITimeSnapperPlugin, List(Of TimeSnapperMenuItem)) In pluginEventHandlers

@@ -26,8 +26,9 @@ Namespace TimeSnapper
 
             'Look for transitions, and include the start flag for each slot (the end date/hours will come from the next flag)...
             For idx As Integer = 0 To dvFlags.Count - 2
-                ' Each slot ends where the next flag begins. With a single flag the loop does not
-                ' run, and only the open slot below can be added.
+                ' Each slot ends where the next flag begins. An end-of-day flag starts no slot, as
+                ' the time up to the next flag is idle. With a single flag the loop does not run,
+                ' and only the open slot below can be added.
                 dr = dvFlags(idx).Row
                 Dim drNext As DataRow = dvFlags(idx + 1).Row
 
@@ -38,7 +39,9 @@ Namespace TimeSnapper
                 ' and is stored as 1.33.
                 Dim tsHours As Double = Math.Round(d2.Subtract(d1).TotalHours, 2)
 
-                TimeSheetTable.Rows.Add(dr("Id"), d1, d2, tsHours, dr("FlagType"), dr("Text1"), dr("Text2"), dr("Text3"), dr("Text4"), dr("Text5"), dr("Text6"), dr("Comment"))
+                If CStrNull(dr("FlagType"), "") <> "EOD" Then
+                    TimeSheetTable.Rows.Add(dr("Id"), d1, d2, tsHours, dr("FlagType"), dr("Text1"), dr("Text2"), dr("Text3"), dr("Text4"), dr("Text5"), dr("Text6"), dr("Comment"))
+                End If
             Next
 
             'And for the last row, add it if it's NOT an EOD

@@ -104,8 +104,8 @@ Namespace TimeSnapper
             m_redirectFields = New SortedList
         End Sub
         Public Sub AddRedirectField(ByVal fieldNum As Integer, ByVal columnName As String)
-            ' Unlike the property setter, this never replaces an existing entry.
-            If m_redirectFields(fieldNum) Is Nothing Then m_redirectFields.Add(fieldNum, columnName)
+            ' Unlike the property setter, this never replaces an entry that holds a name.
+            If m_redirectFields(fieldNum) Is Nothing Then m_redirectFields(fieldNum) = columnName
         End Sub
         Default Public Property RedirectFields(ByVal fieldNum As Integer) As String
             Get
