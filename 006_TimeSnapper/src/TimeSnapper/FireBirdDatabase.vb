@@ -656,6 +656,7 @@ Class FireBirdDatabase
     ' If both an id and a date are given, the date query replaces the id query. If neither is
     ' given, the call throws. If no row matches, an empty Flag is returned.
     If flagDate > DateTime.MinValue Then
+      If Not c Is Nothing Then CloseAndDispose(c.Connection, c)
       If LessThan Then
         ' With LessThan set, this returns the flag with the latest date strictly before flagDate.
         c = CreateCommand("select id, flagdate, flagtype, text1, text2, text3, text4, text5, text6, comment, color from flag where flagdate = (select max(flagdate) from flag where flagdate < " & FireBirdDbDate(flagDate) & ")")
@@ -1444,9 +1445,10 @@ Class FireBirdDatabase
       End While
       CloseReader(dr)
     Catch ex As Exception
-      CloseAndDispose(c.Connection, c)
       Log.WriteException(ex, "Exception adding word rules")
       Throw
+    Finally
+      CloseAndDispose(c.Connection, c)
     End Try
 
   End Sub

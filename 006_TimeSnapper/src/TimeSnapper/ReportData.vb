@@ -377,6 +377,7 @@ Namespace TimeSnapper
                         ' Written next to the copied stylesheets, so the bare file name stored in
                         ' img-src resolves from the report.
                         bmp.Save(ReportsLoader.GetReportsDestinationFolder() & ProgramImageName(progId), Imaging.ImageFormat.Png)
+                        bmp.Dispose()
                     End If
 
                 End If
