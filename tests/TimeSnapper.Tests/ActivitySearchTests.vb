@@ -43,6 +43,11 @@ Public Class ActivitySearchTests
             frm.SetDate(day.AddDays(-1))
             TestShots.Pump(Function() frm.btnSearch.Enabled)
             Assert.Equal("No results found.", frm.lblStatus.Text)
+            frm.cboQuickFilter.Text = "https://intranet.example.org/projects/quarterly-plan/" & New String("q"c, 120)
+            frm.btnSearch.PerformClick()
+            TestShots.Pump(Function() frm.btnSearch.Enabled)
+            Assert.Equal("Error while searching.", frm.lblStatus.Text)
+            Assert.True(frm.btnSearch.Enabled)
         Finally
             frm.Close()
             main.Dispose()

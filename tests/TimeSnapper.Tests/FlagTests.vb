@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.Windows.Forms
 Imports TimeSnapper
 Imports TimeSnapperPluginAPI
@@ -109,6 +110,25 @@ Public Class FlagTests
         TestShots.WhileModal(Sub() frm.btnDelete.PerformClick(), Sub(box) box.DialogResult = DialogResult.Yes)
         frm.Close()
         Assert.Equal(0, Common.DB.GetFlags(day, day.AddDays(1)).Rows.Count)
+        main.Dispose()
+    End Sub
+
+    <Fact> Public Sub FlagWindowKeepsTheColourOfAStoredFlag()
+        Dim main As frmMain = TestShots.NewMain()
+        Dim day As Date = Today.AddDays(-1304)
+        Dim picked As New Flag With {.FlagDate = day.AddHours(9), .FlagType = "NOTE", .Comment = "picked green", .Color = Color.LimeGreen}
+        Dim plain As New Flag With {.FlagDate = day.AddHours(10), .FlagType = "NOTE", .Comment = "no colour"}
+        Common.DB.SetFlag(picked)
+        Common.DB.SetFlag(plain)
+        Dim frm As frmFlagInfo = NewFlagWindow(Common.DB.GetFlag(picked.FlagId, Nothing))
+        Assert.Equal(Color.LimeGreen.ToArgb, frm.lblColor.BackColor.ToArgb)
+        frm.btnOk.PerformClick()
+        Assert.Equal(Color.LimeGreen.ToArgb, Common.DB.GetFlag(picked.FlagId, Nothing).Color.ToArgb)
+        frm = NewFlagWindow(Common.DB.GetFlag(plain.FlagId, Nothing))
+        Assert.Equal(Color.DeepSkyBlue.ToArgb, frm.lblColor.BackColor.ToArgb)
+        frm.Close()
+        Common.DB.DeleteFlag(picked.FlagId)
+        Common.DB.DeleteFlag(plain.FlagId)
         main.Dispose()
     End Sub
 
@@ -233,6 +253,22 @@ Public Class FlagTests
             .AutoPopupDialogPopupStyle = 0
             .AutoPopupDaysToPopup = "day"
         End With
+    End Sub
+
+    <Fact> Public Sub LookupConfigurationOpenedFromTheSettingsKeepsTheStoredConnectionString()
+        TestDb.Folder()
+        Dim stored As String = "Provider=SQLOLEDB;Data Source=tasks;Initial Catalog=Projects"
+        Common.MySettings.LookupConnectionString = stored
+        Try
+            Dim frm As New frmLookupsConfig
+            frm.Show()
+            Assert.Equal(stored, frm.txtTaskLookupConnectionString.Text)
+            frm.btnOk.PerformClick()
+            Assert.Equal(stored, Common.MySettings.LookupConnectionString)
+        Finally
+            Common.MySettings.LookupConnectionString = ""
+            Common.MySettings.LookupIntegrationEnabled = False
+        End Try
     End Sub
 
     <Fact> Public Sub FlagLookupReturnsTheTextOfTheFieldAsked()

@@ -136,8 +136,9 @@ Friend Class GotoMenu
 
     Private Sub mnuProductivityWizard_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuProductivityWizard.Click
         ' Shown modally, so this handler returns only after the wizard closes.
-        Dim f As New frmScoreCardWizard
-        f.ShowDialog()
+        Using f As New frmScoreCardWizard
+            f.ShowDialog()
+        End Using
     End Sub
 
     Private Sub mnuOptions_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOptions.Click

@@ -298,13 +298,15 @@ Namespace TimeSnapper
         End Function
 
         Public Function ShowTaskLookupConfigurationForm(ByVal connectionString As String) As System.Windows.Forms.DialogResult
-            Dim frm As New frmLookupsConfig(connectionString)
-            Return frm.ShowDialog
+            Using frm As New frmLookupsConfig(connectionString)
+                Return frm.ShowDialog
+            End Using
         End Function
 
         Public Sub ShowAutoPopupConfigurationForm()
-            Dim frm As New frmAutoPopupConfiguration
-            frm.ShowDialog()
+            Using frm As New frmAutoPopupConfiguration
+                frm.ShowDialog()
+            End Using
         End Sub
 
         ''' <summary>
@@ -316,10 +318,11 @@ Namespace TimeSnapper
         ''' <returns>Nothing if dialog cancelled.</returns>
         ''' <remarks>Shows a TextFieldInfo configuration dialog</remarks>
         Public Function ShowLookupConfigurationForm(ByVal textfieldInfo As TextFieldInfo, ByVal connectionstring As String, ByVal dateformat As String, ByVal captions As String()) As TextFieldInfo
-            Dim frm As New frmLookupConfiguration(textfieldInfo, connectionstring, dateformat, captions)
-            ' Any result other than OK, including closing the window, returns Nothing.
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then Return frm.TextFieldInfo
-            Return Nothing
+            Using frm As New frmLookupConfiguration(textfieldInfo, connectionstring, dateformat, captions)
+                ' Any result other than OK, including closing the window, returns Nothing.
+                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then Return frm.TextFieldInfo
+                Return Nothing
+            End Using
         End Function
     End Class
 End Namespace

@@ -249,9 +249,13 @@ Friend Class frmActivityGrid
     Private Class Searcher
         Public Sub DoSearch()
             ' Do search (from background thread)
-            Dim dt As DataTable
+            Dim dt As DataTable = Nothing
             ' Get results
-            dt = Me.activitySearchCriteria.GetResults
+            Try
+                dt = Me.activitySearchCriteria.GetResults
+            Catch
+                ' dt stays Nothing, which UpdateGrid shows as a failed search.
+            End Try
             UpdateGrid(dt)
         End Sub
 
@@ -278,6 +282,12 @@ Friend Class frmActivityGrid
                 If Me.frm.m_SearchNum <> Me.searchNum Then
                     Exit Sub
                 End If
+                If dt Is Nothing Then
+                    Me.frm.lblStatus.Text = "Error while searching."
+                    Me.frm.btnSearch.Enabled = True
+                    Me.frm.btnCancel.Enabled = False
+                    Exit Sub
+                End If
                 If dt.Rows.Count = 0 Then
                     Me.frm.lblStatus.Text = "No results found."
                 Else
@@ -295,7 +305,7 @@ Friend Class frmActivityGrid
                 Application.DoEvents()
                 Dim durationstring As String = Common.ConvertToDuration(TotalDuration(dt))
                 If dt.Rows.Count <> 0 Then
-                    Me.frm.lblStatus.Text &= String.Format("Total duration: {0}", durationstring)
+                    Me.frm.lblStatus.Text &= String.Format(" Total duration: {0}", durationstring)
                     Application.DoEvents()
                     Me.frm.UpdateQuickFilterCombo(dt)
                 End If

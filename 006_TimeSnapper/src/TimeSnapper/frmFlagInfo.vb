@@ -77,7 +77,7 @@ Friend Class frmFlagInfo
                 ShowPreviousFlag(.FlagDate)
             End If
 
-            lblColor.BackColor = LoadColor(m_flag, m_colorHandPicked)
+            lblColor.BackColor = LoadColor(m_flag, m_colorHandPicked OrElse (.FlagId > 0 AndAlso .Color.ToArgb <> 0))
 
             ' Only a flag already stored (FlagId above 0) can be deleted.
             If .FlagId > 0 Then btnDelete.Enabled = True
@@ -150,8 +150,8 @@ Friend Class frmFlagInfo
     End Sub
 
     ''' <summary>
-    ''' A colour picked by hand always wins. Otherwise known types get fixed colours, and unknown
-    ''' types keep their stored colour. Option Compare Text makes these cases ignore case, so "note"
+    ''' A colour picked by hand, or the one a stored flag was saved with, always wins. Otherwise
+    ''' known types get fixed colours, and unknown types keep their stored colour. Option Compare Text makes these cases ignore case, so "note"
     ''' matches "NOTE".
     ''' </summary>
     Private Shared Function LoadColor(ByVal flag As TimeSnapperPluginAPI.Flag, ByVal handPicked As Boolean) As System.Drawing.Color

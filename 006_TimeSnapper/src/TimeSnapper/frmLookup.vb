@@ -28,6 +28,8 @@ Friend Class frmLookup
     End Property
 
     Private Sub btnSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect.Click, grd.DoubleClick
+        ' Select is disabled when there are no rows, so a double-click then selects nothing.
+        If Not btnSelect.Enabled Then Exit Sub
         SelectCurrentAndClose()
     End Sub
 

@@ -111,14 +111,17 @@ Partial Public Class frmLookupConfiguration
                 Flags.AssignTextFields(lookupForm.SelectedRow, m_fieldInfo.Number, testFlag, actualField)
 
                 'Display the return fields in the test results
-                Dim Tmp As New frmLookupTestResult(testFlag, txtCaption.Text.Trim, actualField.Number)
-                Tmp.ShowDialog()
+                Using Tmp As New frmLookupTestResult(testFlag, txtCaption.Text.Trim, actualField.Number)
+                    Tmp.ShowDialog()
+                End Using
 
             End If
         Catch ex As Exception
             ' Query now holds the prepared text with keywords already replaced, so the message
             ' shows what was actually run.
             MessageBox.Show(String.Format("There was a problem performing the lookup.{0}{0}Details:{0}{1}{0}{0}Query:{0}{2}", vbCrLf, ex.Message, actualField.Query), "TimeSnapper - Test Lookup Query", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            lookupForm.Dispose()
         End Try
 
     End Sub

@@ -14,13 +14,14 @@ Public Class frmLookupsConfig
             Dim l_NewConfig As TextFieldInfo
             ' GetCaptions runs first, so captions typed on this form reach the config form.
             ' Nothing means the stored config is left as it was.
-            l_NewConfig = Common.MyMediator.ShowLookupConfigurationForm(m_TextFieldInfo(l_TextFieldIndex), m_TaskLookupConnectionString, txtTaskLookupDateFormat.Text, l_Captions)
+            l_NewConfig = Common.MyMediator.ShowLookupConfigurationForm(m_TextFieldInfo(l_TextFieldIndex), txtTaskLookupConnectionString.Text, txtTaskLookupDateFormat.Text, l_Captions)
             If Not l_NewConfig Is Nothing Then
                 'Store updated config
                 m_TextFieldInfo(l_TextFieldIndex) = l_NewConfig
                 RefreshForm(m_TextFieldInfo)
             End If
         Catch ex As Exception
+            MessageBox.Show("Unable to edit the lookup: " & ex.Message, "TimeSnapper", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -53,8 +54,10 @@ Public Class frmLookupsConfig
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        ' Runs before Load, which then overwrites the date format and connection string text.
+        ' Runs before Load, which then fills the date format and connection string text again
+        ' from the same settings.
         LoadLookupSettings()
+        m_TaskLookupConnectionString = txtTaskLookupConnectionString.Text
 
     End Sub
 #End Region
