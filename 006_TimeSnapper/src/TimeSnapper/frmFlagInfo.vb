@@ -151,8 +151,8 @@ Friend Class frmFlagInfo
 
     ''' <summary>
     ''' A colour picked by hand, or the one a stored flag was saved with, always wins. Otherwise
-    ''' known types get fixed colours, and unknown types keep their stored colour. Option Compare Text makes these cases ignore case, so "note"
-    ''' matches "NOTE".
+    ''' known types get fixed colours, and unknown types keep their stored colour. Option Compare
+    ''' Text makes these cases ignore case, so "note" matches "NOTE".
     ''' </summary>
     Private Shared Function LoadColor(ByVal flag As TimeSnapperPluginAPI.Flag, ByVal handPicked As Boolean) As System.Drawing.Color
         If handPicked Then
