@@ -11,12 +11,20 @@ Public Class UpdateAndSupportTests
     Private Shared ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs"))
 
     ''' <summary>
-    ''' Through Options -> Proxy pointed at the update stand-in, as the check reaches the vendor's site.
+    ''' Through Options -> Proxy pointed at the update stand-in, as the check reaches the vendor's site
+    ''' over https; the stand-in ends the tunnel with its own certificate for vendor.example, which this
+    ''' test trusts instead of the machine.
     ''' </summary>
     <Fact> Public Sub UpdateCheckOffersANewerVersionSaysUpToDateForTheSameAndReportsAnUnreachableServer()
         TestDb.Folder()
         Dim s As Settings = Common.MySettings
         Dim old As Object() = {s.ProxyAutoDetect, s.ProxyHost, s.ProxyPort, s.ProxyAuthRequired, s.CheckForUpdateAtStartup, s.DownloadUpdatesAutomatically}
+        Dim check As Security.RemoteCertificateValidationCallback = ServicePointManager.ServerCertificateValidationCallback
+        Dim certificates As New List(Of String)
+        ServicePointManager.ServerCertificateValidationCallback = Function(sender, cert, chain, errors)
+                                                                      certificates.Add(cert.Subject)
+                                                                      Return cert.Subject = "CN=vendor.example"
+                                                                  End Function
         Dim port As Integer = FreePort()
         s.ProxyAutoDetect = False
         s.ProxyHost = "127.0.0.1"
@@ -44,6 +52,8 @@ Public Class UpdateAndSupportTests
                 End Using
             End Using
             Assert.Contains("(You are using version 2.0.0.0, the latest version is 2.0.0.1)", offer)
+            ' The version file came through the tunnel, from the server named in the certificate.
+            Assert.Contains("CN=vendor.example", certificates)
             Assert.False(s.CheckForUpdateAtStartup)
             Assert.True(s.DownloadUpdatesAutomatically)
             s.DownloadUpdatesAutomatically = False
@@ -71,6 +81,7 @@ Public Class UpdateAndSupportTests
             s.ProxyAuthRequired = CBool(old(3))
             s.CheckForUpdateAtStartup = CBool(old(4))
             s.DownloadUpdatesAutomatically = CBool(old(5))
+            ServicePointManager.ServerCertificateValidationCallback = check
         End Try
     End Sub
 

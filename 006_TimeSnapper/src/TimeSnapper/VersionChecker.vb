@@ -9,7 +9,7 @@ Imports System.ComponentModel
 Namespace TimeSnapper
 	Friend Class VersionChecker
 		Private bAutoUpdate As Boolean = MySettings.DownloadUpdatesAutomatically
-		Private m_sVersionFileUrl As String = "http://vendor.example/Downloads/versions2.xml"
+		Private m_sVersionFileUrl As String = "https://vendor.example/Downloads/versions2.xml"
 
 		Public Sub New()
 			MyBase.New()
@@ -35,10 +35,13 @@ Namespace TimeSnapper
 				Dim stream As Stream = resp.GetResponseStream
 				Dim sr As StreamReader = New StreamReader(stream)
 				Dim oXmlDocument As XmlDocument = New XmlDocument
-				oXmlDocument.LoadXml(sr.ReadToEnd)
-				sr.Close()
-				stream.Close()
-				resp.Close()
+				Try
+					oXmlDocument.LoadXml(sr.ReadToEnd)
+				Finally
+					sr.Close()
+					stream.Close()
+					resp.Close()
+				End Try
                 req = Nothing
 
 				Dim firstNode As String = oXmlDocument.SelectSingleNode("productVersions/products/product").ToString
@@ -212,6 +215,8 @@ Namespace TimeSnapper
 				Dim stream As Stream = resp.GetResponseStream
 				Dim sr As StreamReader = New StreamReader(stream)
 				Dim sXml As String = sr.ReadToEnd
+				sr.Close()
+				resp.Close()
 			Catch ex As Exception
 				errorMessage = ex.ToString
 				Return False
