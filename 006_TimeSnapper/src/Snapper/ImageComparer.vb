@@ -159,12 +159,16 @@ Public Class ImageComparer
         Dim rec As New Rectangle(0, 0, bmp.Width, bmp.Height)
         Dim bmpdata As System.Drawing.Imaging.BitmapData = bmp.LockBits(rec, System.Drawing.Imaging.ImageLockMode.ReadWrite, bmp.PixelFormat)
         Dim ptr As IntPtr = bmpdata.Scan0
-        ' The copy is width × height × 3 bytes starting at Scan0. For example, 1920 × 1080 gives
-        ' 6,220,800 bytes.
-        Dim bytes As Integer = bmp.Width * bmp.Height * 3
+        ' The copy is the pixel bytes of each row, width × bytes per pixel, taken row by row from
+        ' Scan0 so the padding at the end of a row is left out. For example, 1920 × 1080 at 24 bits
+        ' gives 6,220,800 bytes.
+        Dim rowBytes As Integer = bmp.Width * Image.GetPixelFormatSize(bmp.PixelFormat) \ 8
+        Dim bytes As Integer = rowBytes * bmp.Height
         Dim rgbvalues(bytes - 1) As Byte
 
-        Marshal.Copy(ptr, rgbvalues, 0, bytes)
+        For row As Integer = 0 To bmp.Height - 1
+            Marshal.Copy(IntPtr.Add(ptr, row * bmpdata.Stride), rgbvalues, row * rowBytes, rowBytes)
+        Next
         ' rgbvalues is a separate array, so the bits can be unlocked before it is hashed.
         bmp.UnlockBits(bmpdata)
 
