@@ -18,7 +18,7 @@ Public Class Log
         Try
             ' The file is opened and closed on each call, so nothing stays locked between writes.
             sw = File.AppendText(LogFilename)
-            sw.WriteLine("[" & Now.ToString("yyyy-MM-dd hh:mm:ss") & "] " & text)
+            sw.WriteLine("[" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "] " & text)
         Catch ex As Exception
             ' we can't seem to write to the log file, so stop trying to do so.
             ' most likely reason why we can't write to the log file is simply because

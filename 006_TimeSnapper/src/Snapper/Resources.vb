@@ -51,8 +51,9 @@ Public Class Resources
     Private Shared Function GetEmbeddedIcon(ByVal filename As String) As Icon
         ' The resource name is "Snapper." plus the file name, looked up in the entry assembly
         ' rather than this one.
-        Dim iconStream As Stream = Assembly.GetEntryAssembly.GetManifestResourceStream("Snapper." & filename)
-        Return New Icon(iconStream)
+        Using iconStream As Stream = Assembly.GetEntryAssembly.GetManifestResourceStream("Snapper." & filename)
+            Return New Icon(iconStream)
+        End Using
     End Function
 
     Private Shared s_videoRecord As Image
@@ -77,7 +78,11 @@ Public Class Resources
 
     Private Shared Function GetEmbeddedImage(ByVal filename As String) As Image
         Dim imageStream As Stream = Assembly.GetEntryAssembly.GetManifestResourceStream("Snapper." & filename)
-        Dim img As Image = Image.FromStream(imageStream)
+        ' The image is copied into a new bitmap, which does not need the stream once it is closed.
+        Dim img As Image
+        Using loaded As Image = Image.FromStream(imageStream)
+            img = New Bitmap(loaded)
+        End Using
         imageStream.Close()
         Return img
     End Function

@@ -48,9 +48,9 @@ Friend Class Settings
                     Dim s As String = sr.ReadLine()
                     If s.Trim() <> "" Then
                         Try
-                            ' Only the text between the first and second "=" becomes the value.
-                            ' For example, "a=b=c" stores "b".
-                            Dim arr As String() = Split(s, "=")
+                            ' Everything after the first "=" becomes the value. For example,
+                            ' "a=b=c" stores "b=c".
+                            Dim arr As String() = Split(s, "=", 2)
                             strPropName = CType(arr.GetValue(0), String).Trim
                             ' A non-blank line without "=" has no second element, so it throws
                             ' here. That shows the message once for each such line.

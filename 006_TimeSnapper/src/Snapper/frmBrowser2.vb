@@ -121,6 +121,11 @@ Public Class frmBrowser2
             btnPlay.Enabled = True
             txtInterval.Enabled = True
         Else
+            m_filenames = Nothing
+            If Not Me.PictureBox1.Image Is Nothing Then
+                Me.PictureBox1.Image.Dispose()
+                Me.PictureBox1.Image = Nothing
+            End If
             trackbar.TimePoints = Nothing
             trackbar.Enabled = False
             btnPlay.Enabled = False
@@ -156,20 +161,24 @@ Public Class frmBrowser2
 
     Private Function GetTimePoints(ByVal files As String()) As SortedList
         Dim timepoints As New SortedList
+        Dim kept As New SortedList
         Dim time As Date
         For Each sFile As String In files
             Try
                 If Common.IsValidFilename(sFile) Then
                     time = Common.GetTimeFromFile(sFile)
                     ' SortedList.Add throws on a duplicate time. That file is then logged and left
-                    ' off the timeline.
+                    ' off the timeline and out of m_filenames.
                     timepoints.Add(time, time)
+                    kept.Add(time, sFile)
                 End If
             Catch ex As Exception
                 Log.WriteLine(ex.Message)
             End Try
         Next
 
+        ' m_filenames keeps the files of the timeline in its order, so a trackbar index finds its file.
+        m_filenames = CType(New ArrayList(kept.GetValueList).ToArray(GetType(String)), String())
         Return timepoints
     End Function
 
@@ -344,6 +353,8 @@ Public Class frmBrowser2
     End Sub
 
     Private Sub miOpenContainingFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miOpenContainingFolder.Click
+        ' A day without snapshots has no file to show in its folder.
+        If m_filenames Is Nothing OrElse m_filenames.Length = 0 Then Return
         Dim startInfo As New ProcessStartInfo
         startInfo.FileName = "explorer.exe"
         ' /select makes Explorer open the folder with the file highlighted. The quotes keep paths

@@ -82,6 +82,7 @@ Namespace Snapper
 
             previewWindow.ShowDialog()
             pbPreview.Image = Nothing
+            previewWindow.Dispose()
         End Sub
 
         Private Function CreateTestImage() As String

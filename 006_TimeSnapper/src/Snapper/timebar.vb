@@ -180,6 +180,7 @@ Namespace Snapper
                 p.EndCap = Drawing2D.LineCap.ArrowAnchor
                 ' Runs from the top of the control down to 6 pixels above the axis.
                 g.DrawLine(p, x, -AxisTop, x, -4 - 2) 'don't overlap with the axis
+                p.Dispose()
                 g.Restore(state)
             End If
         End Sub
@@ -190,6 +191,7 @@ Namespace Snapper
         End Function
 
         Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
+            MyBase.OnResize(e)
             ' Every x position scales with the width, so the whole control must be redrawn.
             Me.Invalidate()
         End Sub
