@@ -101,30 +101,33 @@ Partial Public Class frmTimesheetConfiguration
 
         ' An empty result after substitution opens no connection and runs nothing.
         If queryText <> "" Then
-            Using conn As New OleDbConnection(txtConnectionString.Text), comm As New OleDbCommand()
-                comm.Connection = conn
+            Dim conn As New OleDbConnection(txtConnectionString.Text)
+            Dim comm As New OleDbCommand()
+            comm.Connection = conn
 
-                Try
-                    conn.Open()
-                Catch ex As Exception
-                    MessageBox.Show("Unable to connect to the database: " & ex.Message, Text & " - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    ' Return here so the statement is never run on a connection that failed to open.
-                    Return
-                End Try
+            Try
+                conn.Open()
+            Catch ex As Exception
+                MessageBox.Show("Unable to connect to the database: " & ex.Message, Text & " - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                ' Return here so the statement is never run on a connection that failed to open.
+                Return
+            End Try
 
-                Try
-                    comm.CommandText = queryText
-                    ' The statement really runs against the database with no transaction, so anything
-                    ' it changes stays changed.
-                    comm.ExecuteNonQuery()
-                Catch ex As Exception
-                    ' The message shows the full exception and the query after keyword substitution,
-                    ' so the user sees exactly what was sent.
-                    MessageBox.Show( _
-                        String.Format("There was a problem while running this code.{0}{0}Details:{0}{1}{0}{0}Query:{0}{2}", ControlChars.NewLine, ex, queryText), _
-                        "TimeSnapper - Test Timesheet Query", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                End Try
-            End Using
+            Try
+                comm.CommandText = queryText
+                ' The statement really runs against the database with no transaction, so anything
+                ' it changes stays changed.
+                comm.ExecuteNonQuery()
+            Catch ex As Exception
+                ' The message shows the full exception and the query after keyword substitution,
+                ' so the user sees exactly what was sent.
+                MessageBox.Show( _
+                    String.Format("There was a problem while running this code.{0}{0}Details:{0}{1}{0}{0}Query:{0}{2}", ControlChars.NewLine, ex, queryText), _
+                    "TimeSnapper - Test Timesheet Query", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                comm.Dispose()
+                conn.Dispose()
+            End Try
         End If
     End Sub
 
