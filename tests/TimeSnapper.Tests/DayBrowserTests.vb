@@ -234,4 +234,32 @@ Public Class DayBrowserTests
         Assert.Equal(t, bar.SelectedTime)
         bar.Dispose()
     End Sub
+
+    <Fact> Public Sub GradeThatFailsInTheBackgroundIsLoggedAndTheProgramRuns()
+        Dim main As frmMain = TestShots.NewMain()
+        Dim shots As Activity() = RecordDay(Today.AddDays(-1007))
+        Dim logFile As String = TestDb.LogFile()
+        Dim logStart As Integer = IO.File.ReadAllText(logFile).Length
+        Dim logged As Func(Of String) = Function() IO.File.ReadAllText(logFile).Substring(logStart)
+        Dim cs As Reflection.FieldInfo = GetType(FireBirdDatabase).GetField("m_cs", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim good As String = CStr(cs.GetValue(Common.DB))
+        Common.MySettings.DayBrowserShowScore = True
+        Common.MyMediator.ShowBrowseDayForm(shots(0).SnapDate)
+        Dim frm As frmBrowser2 = TestShots.OpenForm(Of frmBrowser2)()
+        Try
+            TestShots.Pump(Function() frm.lblScore.Visible AndAlso frm.lblScore.Text <> "")
+            TestShots.Pump(Function() False, 500)
+            ' The database cannot be opened while the grade is worked out again; the open gives up
+            ' after its retries.
+            cs.SetValue(Common.DB, good.Replace("TimeSnapper.fdb", "Missing.fdb"))
+            GetType(frmBrowser2).GetMethod("CalculateScore", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, Nothing)
+            TestShots.Pump(Function() logged().Contains("Callback from score calculator"), 30000)
+            Assert.Contains("Callback from score calculator", logged())
+        Finally
+            cs.SetValue(Common.DB, good)
+            Common.MySettings.DayBrowserShowScore = False
+            frm.Close()
+            main.Dispose()
+        End Try
+    End Sub
 End Class

@@ -35,6 +35,42 @@ Public Class OptionsTests
         main.Dispose()
     End Sub
 
+    <Fact> Public Sub OkWithABlankProxyPortAsksForAPortAndKeepsTheStoredOne()
+        Dim main As frmMain = TestShots.NewMain()
+        Dim s As Settings = Common.MySettings
+        Dim saved As Object() = {s.ProxyAutoDetect, s.ProxyHost, s.ProxyPort}
+        Dim started As Boolean, thrown As Exception = Nothing, result As DialogResult = DialogResult.Abort
+        Try
+            Using boxes As New MessageBoxWatcher(DialogResult.OK)
+                TestShots.WhileModal(Sub() Common.MyMediator.ShowOptionsForm(Mediator.eOptionsTabPage.tabProxy),
+                                     Sub(frm)
+                                         If started Then Return
+                                         started = True
+                                         Dim options As frmOptions = DirectCast(frm, frmOptions)
+                                         options.rbUseProxy.Checked = True
+                                         options.txtProxyPort.Text = ""
+                                         Try
+                                             options.btnOk.PerformClick()
+                                         Catch ex As Exception
+                                             thrown = ex
+                                         End Try
+                                         result = frm.DialogResult
+                                         frm.Close()
+                                     End Sub)
+                Assert.Null(thrown)
+                Assert.Equal(DialogResult.None, result)
+                Assert.Equal(1, boxes.Shown.Count)
+                Assert.Contains("proxy port", boxes.Shown(0))
+            End Using
+            Assert.Equal(CInt(saved(2)), s.ProxyPort)
+        Finally
+            s.ProxyAutoDetect = CBool(saved(0))
+            s.ProxyHost = CStr(saved(1))
+            s.ProxyPort = CInt(saved(2))
+            main.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Shots older and newer than the limit; the old pinned one stays.
     ''' </summary>

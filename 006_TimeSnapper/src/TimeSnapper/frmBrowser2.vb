@@ -1022,7 +1022,7 @@ Friend Class frmBrowser2
             Catch ex As System.ComponentModel.Win32Exception
                 Try
                     'When there's no default editor, fall back to Paint.
-                    System.Diagnostics.Process.Start("paint", filename)
+                    System.Diagnostics.Process.Start("mspaint", """" & filename & """")
                 Catch exx As Exception
                     MessageBox.Show("There was a problem while trying to edit the snapshot using your default editor." & vbNewLine & vbNewLine & _
                         "When that happened we decided to try using 'MSPaint' to edit the image." & vbNewLine & vbNewLine & _
@@ -1255,10 +1255,9 @@ Friend Class frmBrowser2
         ' The day is carried in the state object so the callback can compare it with the day now
         ' on screen.
         Dim stuff As ScoreCardParams = CType(ar.AsyncState, ScoreCardParams)
-        stuff.Grade = stuff.Delegate.EndInvoke(ar)
 
         Try
-
+            stuff.Grade = stuff.Delegate.EndInvoke(ar)
 
             ' The result is dropped if the user moved to another day while the grade was being
             ' worked out.
@@ -1290,7 +1289,7 @@ Friend Class frmBrowser2
                 End Try
             End If
         Catch ex As Exception
-            'ignore --possibly if the day browser was already closed.
+            'ignore --the grade could not be worked out, or possibly the day browser was already closed.
             Log.WriteException(ex, "Callback from score calculator, possibly when Day Browser already closed", False)
         End Try
     End Sub

@@ -116,6 +116,7 @@ Partial Friend Class frmOptions
         f.ShowDialog()
         ' Clearing the image here keeps pbPreview the only owner of the Bitmap.
         pb.Image = Nothing
+        f.Dispose()
 
     End Sub
 
@@ -211,8 +212,8 @@ Partial Friend Class frmOptions
     End Sub
 
     ''' <summary>
-    ''' The values below reach MySettings before the password checks. When a check exits early, the
-    ''' form stays open and those values stay assigned.
+    ''' The values below reach MySettings before the proxy port and password checks. When a check
+    ''' exits early, the form stays open and the values assigned before it stay assigned.
     ''' </summary>
     Private Sub SaveSettings()
         MySettings.ImageFormat = cboFileType.Text
@@ -232,7 +233,15 @@ Partial Friend Class frmOptions
         MySettings.ProxyHost = txtProxyHost.Text
         MySettings.ProxyUserName = txtProxyUsername.Text
         MySettings.ProxyPassword = txtProxyPassword.Text
-        MySettings.ProxyPort = CInt(txtProxyPort.Text)
+        Dim proxyPort As Integer
+        If Integer.TryParse(txtProxyPort.Text, proxyPort) = False Then
+            tabOptions.SelectedTab = tabProxy
+            txtProxyPort.Focus()
+            txtProxyPort.SelectAll()
+            MessageBox.Show("The proxy port must be a valid integer")
+            Exit Sub
+        End If
+        MySettings.ProxyPort = proxyPort
         MySettings.ProxyAuthRequired = chkProxyAuthentication.Checked
 
         If txtGlobalShortcutKey.Text.Trim = "" Then
@@ -999,7 +1008,6 @@ Partial Friend Class frmOptions
 
         Dim theEntry As ICSharpCode.SharpZipLib.Zip.ZipEntry
 
-        theEntry = s.GetNextEntry()
         System.IO.Directory.CreateDirectory(ExtractDir)
         Dim baseDir As String = System.IO.Path.GetFullPath(ExtractDir)
         If Not baseDir.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()) Then
@@ -1009,6 +1017,7 @@ Partial Friend Class frmOptions
             baseDir &= System.IO.Path.DirectorySeparatorChar
         End If
         Try
+            theEntry = s.GetNextEntry()
             While Not theEntry Is Nothing
                 ' GetFullPath resolves ".." segments, so the StartsWith test below sees where an
                 ' entry really lands.
