@@ -162,16 +162,18 @@ Friend Class frmCloudConfig
         End With
 
         If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ' The file is read as UTF-7, one rule per line.
-            Dim sr As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(dlg.FileName, System.Text.Encoding.UTF7)
-
-            resp = sr.ReadLine
-
-            Do Until resp Is Nothing
-                SavePhraseOrWord(resp)
+            ' The file is read in the system's ANSI code page unless it starts with a byte order
+            ' mark, one rule per line.
+            Using sr As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(dlg.FileName, System.Text.Encoding.Default)
 
                 resp = sr.ReadLine
-            Loop
+
+                Do Until resp Is Nothing
+                    SavePhraseOrWord(resp)
+
+                    resp = sr.ReadLine
+                Loop
+            End Using
 
             MessageBox.Show("Import completed successfully.", "TimeSnapper - Wordlist Import", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If

@@ -43,11 +43,12 @@ Friend Class frmFilters
 
    Private Sub NewFilter()
 
-      Dim frm As New frmFilterProperties(Nothing)
+      Using frm As New frmFilterProperties(Nothing)
 
-      If frm.ShowDialog() = DialogResult.OK Then
-         Me.LoadFilters()
-      End If
+         If frm.ShowDialog() = DialogResult.OK Then
+            Me.LoadFilters()
+         End If
+      End Using
 
       Me.UpdateButtons()
    End Sub
@@ -62,13 +63,13 @@ Friend Class frmFilters
 
    Private Sub ChangeFilter()
       If Me.lbFilters.SelectedIndex < 0 Then Exit Sub
-      Dim Frm As New frmFilterProperties(Me.lbFilters.SelectedItem.ToString)
-      If Frm.ShowDialog = DialogResult.OK Then
-         ' Read before LoadFilters clears the list, so this is the name the item had before
-         ' editing.
-         Me.m_selectedFilterName = Me.lbFilters.SelectedItem.ToString
-         Me.LoadFilters()
-      End If
+      Using Frm As New frmFilterProperties(Me.lbFilters.SelectedItem.ToString)
+         If Frm.ShowDialog = DialogResult.OK Then
+            ' The name as saved, so a renamed filter is selected again after LoadFilters.
+            Me.m_selectedFilterName = Frm.txtFilterName.Text.Trim()
+            Me.LoadFilters()
+         End If
+      End Using
    End Sub
 
    Private Sub DeleteFilter()

@@ -320,6 +320,7 @@ Public Class frmScoreCardWizard
             ' In VB a Nothing string equals String.Empty, so a missing path also takes the else
             ' branch.
             If path <> String.Empty AndAlso System.IO.File.Exists(path) Then
+                If Not m_icon Is Nothing Then Win32.User32.DestroyIcon(m_icon.Handle)
                 m_icon = Win32.Shell32.GetProgramIcon(path, False)
                 pbProgramIcon.Invalidate()
                 desc = FileVersionInfo.GetVersionInfo(path).ProductName
@@ -327,6 +328,7 @@ Public Class frmScoreCardWizard
 
                 If Not m_icon Is Nothing Then
                     Win32.User32.DestroyIcon(m_icon.Handle)
+                    m_icon = Nothing
                 End If
                 pbProgramIcon.Invalidate()
             End If
@@ -337,7 +339,7 @@ Public Class frmScoreCardWizard
             ' Usage is this program's share of all programs' time, e.g. 900 of 3600 gives 25%.
             txtProgramDescription.Text = desc & vbCrLf & _
                 If(path <> String.Empty, path.ToLower & vbCrLf, "").ToString & _
-                String.Format("Total usage: {0}%", Math.Round(plb.TotalDuration * 100.0 / m_totalDuration, 2)) & vbCrLf & _
+                String.Format("Total usage: {0}%", If(m_totalDuration = 0, 0, Math.Round(plb.TotalDuration * 100.0 / m_totalDuration, 2))) & vbCrLf & _
                 String.Format("Total time: {0}", ConvertToDuration(plb.TotalDuration))
         End If
     End Sub
@@ -498,7 +500,7 @@ Public Class frmScoreCardWizard
         Next
 
         ' Share of all recorded time spent in productive programs, e.g. 1800 of 7200 shows "25%".
-        lblCoveragePercentage.Text = CStr(Math.Round(totalProductiveDuration * 100.0 / m_totalDuration, 2)) & "%"
+        lblCoveragePercentage.Text = CStr(If(m_totalDuration = 0, 0, Math.Round(totalProductiveDuration * 100.0 / m_totalDuration, 2))) & "%"
     End Sub
 
     Private Sub AddKeyword()
