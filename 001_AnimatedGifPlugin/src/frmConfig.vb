@@ -132,7 +132,7 @@ Public Class frmConfig
 #Region "Icon loading"
     'Properties to read the icon from the designer stream (more reliable than GetIcon());
     '*** Need to have these set to "Embedded resource" in the properties list to take effect
-    Private s_videoPlay As Icon
+    Private m_videoPlay As Icon
 
 
     'Trap any errors in loading the icon - do not let it interfere with the Form Showing.
@@ -149,8 +149,8 @@ Public Class frmConfig
     Private ReadOnly Property VideoPlay() As Icon
         Get
             ' The icon is loaded once and cached for this form instance.
-            If s_videoPlay Is Nothing Then s_videoPlay = GetEmbeddedIcon("videocamera_play.png")
-            Return s_videoPlay
+            If m_videoPlay Is Nothing Then m_videoPlay = GetEmbeddedIcon("videocamera_play.png")
+            Return m_videoPlay
         End Get
     End Property
 
