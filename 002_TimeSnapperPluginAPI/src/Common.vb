@@ -26,7 +26,7 @@ Public Class Common
         ' with no scheme, such as "example.com/x", skips this step.
         If start > 0 Then
             'Strip off protocol
-            url = url.Substring((start + 3))
+            url = url.Substring(start + 3)
         End If
         If url.StartsWith("www.") Then
             'Strip off leading www.
@@ -82,15 +82,15 @@ End Class
 ''' Wraps the caller's list without copying it. SelectedActivities returns that same instance.
 ''' </summary>
 Public Class ActivityBrowserState
-    Private m_al As List(Of Activity)
+    Private m_selectedActivities As List(Of Activity)
 
-    Public Sub New(ByVal al As List(Of Activity))
-        m_al = al
+    Public Sub New(ByVal selectedActivities As List(Of Activity))
+        m_selectedActivities = selectedActivities
     End Sub
 
     Public ReadOnly Property SelectedActivities() As List(Of Activity)
         Get
-            Return m_al
+            Return m_selectedActivities
         End Get
     End Property
 End Class

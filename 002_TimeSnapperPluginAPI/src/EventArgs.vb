@@ -262,8 +262,8 @@ Public Class PluginsLoadedEventArgs
         Me.m_plugins = New ITimeSnapperPlugin(plugins.Count - 1) {}
         Dim i As Integer = 0
         ' For Each follows list order, so i matches each item's list index.
-        For Each o As Object In plugins
-            m_plugins(i) = DirectCast(o, ITimeSnapperPlugin)
+        For Each plugin As ITimeSnapperPlugin In plugins
+            m_plugins(i) = plugin
             i += 1
         Next
     End Sub
