@@ -131,7 +131,7 @@ Partial Public Class TimeBar
             m_flags = New SortedList
             m_busyIntervals = New SortedList(Of DateTime, Interval)
         Catch ex As Exception
-            Windows.Forms.MessageBox.Show(("A problem occurred while initialising the TimeBar. That is rather odd." & Chr(13) & Chr(10)) + ex.Message, "TimeBar Init Error", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
+            Windows.Forms.MessageBox.Show("A problem occurred while initialising the TimeBar. That is rather odd." & vbCrLf & ex.Message, "TimeBar Init Error", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
 
         End Try
     End Sub
@@ -168,7 +168,7 @@ Partial Public Class TimeBar
         ' ticks spaced (Width - 30) / 8 apart.
         Dim nCells As Integer = Math.Ceiling(ts.TotalHours) + 1
 
-        Dim fMarginX As Single = (Me.Width - AxisTop) / (nCells - 1)
+        Dim fCellWidth As Single = (Me.Width - AxisTop) / (nCells - 1)
 
 
         DrawSunkenLineProtected(g, MarginX, AxisTop, Me.Width - MarginX, AxisTop)
@@ -190,7 +190,7 @@ Partial Public Class TimeBar
                 g.DrawString(TimeAsString(hour), Font, Drawing.Brushes.Black, dX - s.Width / 2, 6)
                 leftBound = dX + s.Width / 2
             End If
-            dX = dX + fMarginX
+            dX = dX + fCellWidth
             ' Hours can pass 23; TimeAsString adds them to today, so 25 is labelled as 1:00.
             hour = hour + nTickerSpacing
         Next
@@ -198,7 +198,7 @@ Partial Public Class TimeBar
         g.Restore(state)
         state = g.Save()
         g.TranslateTransform(MarginX, 14)
-        Dim rectBounds As RectangleF = New RectangleF(0, 0, Me.Width, 16)
+        Dim rectBounds As RectangleF = New RectangleF(0, 0, Me.Width, BarHeight)
         ' LinearGradientBrush rejects a zero-size rectangle, so a 1x1 one is used when the
         ' control has no width.
         If Me.Width = 0 Or rectBounds = Nothing Then
@@ -326,7 +326,7 @@ Partial Public Class TimeBar
 
             ' A single-point interval has zero length, so its width is raised to at least 1
             ' px.
-            Dim intervalRect As Rectangle = System.Drawing.Rectangle.Round(New RectangleF(x1, 0, Math.Max(x2 - x1, 1), 16))
+            Dim intervalRect As Rectangle = System.Drawing.Rectangle.Round(New RectangleF(x1, 0, Math.Max(x2 - x1, 1), BarHeight))
             ' In the combined mode only known-unproductive intervals use the secondary brush.
             ' Productive and unknown intervals use the primary one.
             If nowShowing = DisplayMode.ShowProductiviteAndUnproductive AndAlso pair.Value.Productive.HasValue AndAlso Not pair.Value.Productive.Value Then
@@ -853,7 +853,7 @@ Partial Public Class TimeBar
             Dim x As Integer = FindX(m_points.Keys(idx))
             ' Repaints only a strip about 6 px either side of the pointer, AxisTop high.
             ' Example: x 229 gives a rectangle from 238, 12 px wide.
-            Invalidate(New Rectangle(MarginX + x - (ThePointerWidth + 1), 0, ((ThePointerWidth) * 2) + 2, AxisTop))
+            Invalidate(New Rectangle(MarginX + x - (ThePointerWidth + 1), 0, ThePointerWidth * 2 + 2, AxisTop))
         End If
     End Sub
 
