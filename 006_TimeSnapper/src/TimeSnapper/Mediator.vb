@@ -1,8 +1,8 @@
 Option Compare Text
 Option Explicit On
 Option Strict On
-Imports TSControls
-Imports TimeSnapper.TimeSnapperPluginAPI
+Imports TimeSnapper.Controls
+Imports TimeSnapperPluginAPI
 
 Namespace TimeSnapper
     ''' <summary>

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Text.RegularExpressions
 Imports System.Threading
-Imports TSControls
+Imports TimeSnapper.Controls
 Imports System.Globalization
 Imports TimeSnapperPluginAPI
 Namespace TimeSnapper

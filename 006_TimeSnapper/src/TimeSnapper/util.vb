@@ -7,7 +7,7 @@ Imports System.Drawing.Imaging
 Imports TimeSnapper.Controls
 Imports System.Windows.Forms
 Imports System.Runtime.InteropServices
-Imports TimeSnapper.PluginAPI
+Imports TimeSnapperPluginAPI
 
 Namespace TimeSnapper
 #Region " General Utilities "
