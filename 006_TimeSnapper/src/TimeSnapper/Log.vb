@@ -38,10 +38,10 @@ Namespace TimeSnapper
                 Else
                     ' The CRLF and tab arguments also pass through the replacement in WriteLine,
                     ' so these continuation lines end up with two tabs.
-                    WriteLine("[ERROR]{0}, Type: {1}{2}{3}Context: {4}{2}{3}MESSAGE: {5}", prefix, exception.GetType, Chr(13) & Chr(10), "" & Chr(9), context, exception.Message)
+                    WriteLine("[ERROR]{0}, Type: {1}{2}{3}Context: {4}{2}{3}MESSAGE: {5}", prefix, exception.GetType, vbCrLf, vbTab, context, exception.Message)
 
                     ' write stack trace
-                    If exception.StackTrace IsNot Nothing Then WriteLine("[ERROR]{0}{1}", "" & Chr(9), exception.StackTrace.Replace(" in ", Chr(13) & Chr(10) & "[ERROR]" & Chr(9) & "in: "), "")
+                    If exception.StackTrace IsNot Nothing Then WriteLine("[ERROR]{0}{1}", vbTab, exception.StackTrace.Replace(" in ", vbCrLf & "[ERROR]" & vbTab & "in: "), "")
 
                     ' If inner exception then report it
                     If exception IsNot Nothing And exception.InnerException IsNot Nothing Then WriteException(exception.InnerException, "Inner Exception", True)
@@ -53,7 +53,7 @@ Namespace TimeSnapper
         Public Shared Sub WriteLine(ByVal text As String, Optional ByVal NoNewLine As Boolean = False)
             ' Every CRLF gains a tab, so continuation lines sit indented under the timestamped
             ' entry. A bare LF is left as it is.
-            text = text.Replace(Chr(13) & Chr(10), Chr(13) & Chr(10) & "" & Chr(9))
+            text = text.Replace(vbCrLf, vbCrLf & vbTab)
 
             Dim sw As IO.StreamWriter = Nothing
             ' Once a failed write or size check clears this, nothing sets it back, so logging
@@ -146,10 +146,10 @@ Namespace TimeSnapper
                         ' fails both errors are shown.
                         System.Diagnostics.Process.Start("notepad", LogFilename)
                     Catch ex As Exception
-                        MessageBox.Show("There was a problem while trying to view the log file using your default log file editor." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "When that happened we decided to try using 'NotePad' to open the file." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "That failed too." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Here's the two errors:" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & winEx.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "And Secondly:" & Chr(13) & Chr(10) & ex.Message, "TimeSnapper - Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        MessageBox.Show("There was a problem while trying to view the log file using your default log file editor." & vbCrLf & vbCrLf & "When that happened we decided to try using 'NotePad' to open the file." & vbCrLf & vbCrLf & "That failed too." & vbCrLf & vbCrLf & "Here's the two errors:" & vbCrLf & vbCrLf & winEx.Message & vbCrLf & vbCrLf & "And Secondly:" & vbCrLf & ex.Message, "TimeSnapper - Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End Try
                 Catch e As Exception
-                    MessageBox.Show("There was a problem while loading your default log file editor." & Chr(13) & Chr(10) & e.Message, "TimeSnapper - Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    MessageBox.Show("There was a problem while loading your default log file editor." & vbCrLf & e.Message, "TimeSnapper - Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End Try
             Else
                 MessageBox.Show("No logfile generated.", "TimeSnapper", MessageBoxButtons.OK, MessageBoxIcon.Information)

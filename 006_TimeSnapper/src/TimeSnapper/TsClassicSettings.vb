@@ -137,7 +137,7 @@ Friend Class TsClassicSettings
     Public ReadOnly Property Interval() As Integer
         Get
             ' The string is converted implicitly to Integer, and non-numeric text throws.
-            Return CStr(GetPropertyValue("Interval", "0"))
+            Return GetPropertyValue("Interval", "0")
         End Get
     End Property
 

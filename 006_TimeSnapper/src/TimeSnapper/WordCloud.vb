@@ -127,7 +127,7 @@ Namespace TimeSnapper
             Next
 
             'SD
-            Dim sd As Double = Math.Sqrt((standardDeviationSum / (count - 1)))
+            Dim sd As Double = Math.Sqrt(standardDeviationSum / (count - 1))
 
             '' Apply values
             For Each dr As DataRow In t.Rows

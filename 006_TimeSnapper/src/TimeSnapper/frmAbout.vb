@@ -19,10 +19,9 @@ Namespace TimeSnapper
         End Sub
         Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
             Dim copyright As String
-            copyright = CType( _
-                CType(Assembly.GetExecutingAssembly().GetCustomAttributes( _
+            copyright = CType(Assembly.GetExecutingAssembly().GetCustomAttributes( _
                 GetType(AssemblyCopyrightAttribute), False)(0),  _
-                AssemblyCopyrightAttribute), AssemblyCopyrightAttribute). _
+                AssemblyCopyrightAttribute). _
                 Copyright.ToString
 
             lblCopyright.Text &= copyright

@@ -338,7 +338,7 @@ Public Class frmScoreCardWizard
 
             ' Usage is this program's share of all programs' time, e.g. 900 of 3600 gives 25%.
             txtProgramDescription.Text = desc & vbCrLf & _
-                If(path <> String.Empty, path.ToLower & vbCrLf, "").ToString & _
+                If(path <> String.Empty, path.ToLower & vbCrLf, "") & _
                 String.Format("Total usage: {0}%", If(m_totalDuration = 0, 0, Math.Round(plb.TotalDuration * 100.0 / m_totalDuration, 2))) & vbCrLf & _
                 String.Format("Total time: {0}", ConvertToDuration(plb.TotalDuration))
         End If
@@ -365,11 +365,11 @@ Public Class frmScoreCardWizard
     Private Sub LoadCaptions()
         Dim text As String
 
-        text = "After you complete this wizard, TimeSnapper will be able to tell you how productive you really are!" & Chr(13) & Chr(10) & Chr(13) & Chr(10)
-        text &= "You'll have to tell us what programs you consider to be your 'Productive Apps' so that we can sort time well spent from time lost." & Chr(13) & Chr(10) & Chr(13) & Chr(10)
-        text &= "You'll also have a chance to give further details about applications, such as the World Wide Web, that are productive sometimes, and a time waster other times." & Chr(13) & Chr(10) & Chr(13) & Chr(10)
-        text &= "Once you're done, TimeSnapper will be able to present you with your grade each day. This way you can measure your productivity and set goals to make personal improvements." & Chr(13) & Chr(10) & Chr(13) & Chr(10)
-        text &= "This isn't about other people telling you what to do. This is a way for you to be honest with yourself and improve your own focus." & Chr(13) & Chr(10) & Chr(13) & Chr(10)
+        text = "After you complete this wizard, TimeSnapper will be able to tell you how productive you really are!" & vbCrLf & vbCrLf
+        text &= "You'll have to tell us what programs you consider to be your 'Productive Apps' so that we can sort time well spent from time lost." & vbCrLf & vbCrLf
+        text &= "You'll also have a chance to give further details about applications, such as the World Wide Web, that are productive sometimes, and a time waster other times." & vbCrLf & vbCrLf
+        text &= "Once you're done, TimeSnapper will be able to present you with your grade each day. This way you can measure your productivity and set goals to make personal improvements." & vbCrLf & vbCrLf
+        text &= "This isn't about other people telling you what to do. This is a way for you to be honest with yourself and improve your own focus." & vbCrLf & vbCrLf
         text &= "Steady progress over time will lead to tremendous rewards."
 
         lblWelcomeText.Text = text
