@@ -437,18 +437,18 @@ Class FireBirdDatabase
   End Sub
 
   Public Sub PinScreenshots(ByVal activityIds As List(Of Integer), ByVal pin As Boolean)
-    Dim pinSnapshotCount As New List(Of String)
+    Dim idBatch As New List(Of String)
     For Each activityId As Integer In activityIds
-      pinSnapshotCount.Add(activityId.ToString)
+      idBatch.Add(activityId.ToString)
       ' Firebird accepts at most 1500 values in an IN list, so ids are sent in batches of 1499.
       ' For example, 3000 ids become two updates of 1499 and one update of 2.
-      If pinSnapshotCount.Count = 1499 Then
-        Common.DB.PinScreenshot(Join(pinSnapshotCount.ToArray, ","), pin)
-        pinSnapshotCount.Clear()
+      If idBatch.Count = 1499 Then
+        Common.DB.PinScreenshot(Join(idBatch.ToArray, ","), pin)
+        idBatch.Clear()
       End If
     Next
-    If pinSnapshotCount.Count > 0 Then
-      Common.DB.PinScreenshot(Join(pinSnapshotCount.ToArray, ","), pin)
+    If idBatch.Count > 0 Then
+      Common.DB.PinScreenshot(Join(idBatch.ToArray, ","), pin)
     End If
   End Sub
 
@@ -1359,12 +1359,11 @@ Class FireBirdDatabase
 
   Private Function GetActivityCloudData(ByVal filter As ReportFilter) As FbDataReader
     Dim result As FbDataReader
-    Const s As String = " select count(*), a.program, a.programcaption " & _
+    Dim sSql As String = " select count(*), a.program, a.programcaption " & _
     "   from activity a " & _
     "  where a.program <> '(Unknown)' " & _
     "   and a.programcaption <> '' " & _
     "   and cast(a.snapdate as date) between @dateFrom and @dateTo - 1 "
-    Dim sSql As String = s
     If filter.Params.Count = 1 Then
       sSql += "    and a.programcaption like @words "
     End If
@@ -1392,15 +1391,15 @@ Class FireBirdDatabase
   End Function
 
   Friend Function GetActivityCloud(ByVal filter As ReportFilter) As DataTable
-    Dim externalExcludes As New WordCloud
+    Dim cloud As New WordCloud
 
     Dim bannedWords As New WordCloud
-    AddWordCloudRules(externalExcludes)
+    AddWordCloudRules(cloud)
 
     If filter.Params.Count = 1 Then
       Dim word As String = CStr(filter.Params(0))
       ' The searched word is added to the excluded words so it is not counted in its own cloud.
-      externalExcludes.ExcludedWords.Add(word, True)
+      cloud.ExcludedWords.Add(word, True)
     End If
 
     Dim dr As FbDataReader = GetActivityCloudData(filter)
@@ -1408,13 +1407,13 @@ Class FireBirdDatabase
       While dr.Read
         Dim total As Integer = CInt(dr(0))
         Dim caption As String = CStr(dr(2))
-        externalExcludes.AddWords(caption, total)
+        cloud.AddWords(caption, total)
       End While
     Finally
       CloseReader(dr)
     End Try
 
-    Return externalExcludes.GenerateList()
+    Return cloud.GenerateList()
   End Function
 
   Private Sub AddWordCloudRules(ByVal wc As WordCloud)
@@ -1429,11 +1428,11 @@ Class FireBirdDatabase
           ' phrase, 3 a word kept together. Any other value is ignored. A row that fails is logged
           ' and skipped.
           Select Case wordType
-            Case 1
+            Case FireBirdDatabase.WordType.Word
               wc.ExcludedWords(word) = True
-            Case 2
+            Case FireBirdDatabase.WordType.Phrase
               wc.ExcludedPhrases(word) = True
-            Case 3
+            Case FireBirdDatabase.WordType.GroupTogether
               ' Keep-together words are added only once, even if the table repeats them.
               If Not wc.KeepTogetherWords.Contains(word) Then
                 wc.KeepTogetherWords.Add(word)

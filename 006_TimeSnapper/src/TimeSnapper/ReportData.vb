@@ -120,8 +120,8 @@ Namespace TimeSnapper
 
                     If dt.Rows.Count <> 0 Then
 
-                        Dim spaceMax As Decimal = 1
-                        spaceMax = FindMax(dt, "MINUTESSPENT", 1)
+                        Dim minutesMax As Decimal = 1
+                        minutesMax = FindMax(dt, "MINUTESSPENT", 1)
 
                         Dim palette As New ColorPalette
                         For Each dr As DataRow In dt.Rows
@@ -130,7 +130,7 @@ Namespace TimeSnapper
                             Dim timeSpent As Integer = CInt(dr.Item("MinutesSpent"))
                             ' Integer divided by Decimal gives Decimal. For example, 90 minutes
                             ' against a 480 minute peak is 18.75, which rounds to 19.
-                            Dim pct As Decimal = Math.Round(timeSpent / spaceMax * 100, 0)
+                            Dim pct As Decimal = Math.Round(timeSpent / minutesMax * 100, 0)
                             Dim col = palette.NextColor
                             Dim isWeekend As Boolean = dtDate.DayOfWeek = DayOfWeek.Saturday OrElse dtDate.DayOfWeek = DayOfWeek.Sunday
 

@@ -1235,9 +1235,9 @@ Namespace TimeSnapper
 
         Public Sub NotifyPlugins(ByVal tsMenu As TimeSnapperMenu, ByVal menuAction As MenuAction, ByVal sender As Object, ByVal e As EventArgs)
             If ((m_PluginMenuHandlers IsNot Nothing) AndAlso (m_PluginMenuHandlers.ContainsKey(tsMenu))) Then
-                Dim pluginEventHandlers As Dictionary(Of ITimeSnapperPlugin, List(Of TimeSnapperMenuItem)) = m_PluginMenuHandlers(tsMenu)
-                If ((pluginEventHandlers IsNot Nothing) AndAlso (pluginEventHandlers.Count > 0)) Then
-                    For Each PluginAndItems As KeyValuePair(Of ITimeSnapperPlugin, List(Of TimeSnapperMenuItem)) In pluginEventHandlers
+                Dim pluginMenuItems As Dictionary(Of ITimeSnapperPlugin, List(Of TimeSnapperMenuItem)) = m_PluginMenuHandlers(tsMenu)
+                If ((pluginMenuItems IsNot Nothing) AndAlso (pluginMenuItems.Count > 0)) Then
+                    For Each PluginAndItems As KeyValuePair(Of ITimeSnapperPlugin, List(Of TimeSnapperMenuItem)) In pluginMenuItems
                         For Each item As TimeSnapperMenuItem In PluginAndItems.Value
                             Select Case menuAction
                                 Case MenuAction.Click
