@@ -154,9 +154,9 @@ Friend Class frmActivityGrid
         BeginDoSearch()
     End Sub
 
-    Public Sub PopulateSearchPanel(ByVal m_activitySearchCriteria As TimeSnapper.ActivitySearchCriteria)
+    Public Sub PopulateSearchPanel(ByVal criteria As TimeSnapper.ActivitySearchCriteria)
 
-        With m_activitySearchCriteria
+        With criteria
             ' If the search parameters exist, restore them to the search panel
             ' otherwise, use defaults
             ' Set criteria back to search controls

@@ -223,17 +223,17 @@ Friend Class frmBrowser2
     ''' seconds. Example: snaps at 10:03:10, 10:03:40 and 10:05:00 give two minutes, so 120 seconds.
     ''' </summary>
     Private Function GetActiveTime() As Integer
-        Dim bothIdx As Integer = Math.Min(timebar.SelectionStartIndex, timebar.SelectedIndex)
+        Dim startIdx As Integer = Math.Min(timebar.SelectionStartIndex, timebar.SelectedIndex)
         Dim endIdx As Integer = Math.Max(timebar.SelectionStartIndex, timebar.SelectedIndex)
         Dim activeTimeCounter As Integer = 0
         If MySettings.Interval > 60 Then
-            For index As Integer = bothIdx To endIdx
+            For index As Integer = startIdx To endIdx
                 activeTimeCounter += CInt(m_activity.Rows(index)("Duration"))
             Next
             Return activeTimeCounter
         Else
             Dim slots As New ArrayList
-            For index As Integer = bothIdx To endIdx
+            For index As Integer = startIdx To endIdx
                 Dim snapTime As DateTime = CDate(m_activity.Rows(index).Item("snapdate"))
                 Dim minutes As Integer = snapTime.Hour * 60 + snapTime.Minute
                 If Not slots.Contains(minutes) Then
@@ -843,11 +843,11 @@ Friend Class frmBrowser2
                 Me.pbScreenshot.Image = Nothing
             End If
 
-            Dim bothIdx As Integer = Math.Min(timebar.SelectionStartIndex, timebar.SelectedIndex)
+            Dim startIdx As Integer = Math.Min(timebar.SelectionStartIndex, timebar.SelectedIndex)
             Dim endIdx As Integer = Math.Max(timebar.SelectionStartIndex, timebar.SelectedIndex)
             ' With no range, SelectionStartIndex is -1, so only the selected image is used.
-            If bothIdx = -1 Then
-                bothIdx = endIdx
+            If startIdx = -1 Then
+                startIdx = endIdx
             End If
 
 
@@ -856,7 +856,7 @@ Friend Class frmBrowser2
             Dim deletedCount As Integer = 0
             ' The loop runs from the highest index down. RemoveAt(i) then never shifts a row that
             ' has not been visited yet.
-            For i As Integer = endIdx To bothIdx Step -1
+            For i As Integer = endIdx To startIdx Step -1
                 Dim activityId As Integer = CInt(Me.m_activity.Rows(i)("Id"))
                 Dim filename As String = CStr(Me.m_activity.Rows(i)("Filename"))
                 Dim isProtected As Boolean = CBool(Me.m_activity.Rows(i)("Protect"))
@@ -866,7 +866,7 @@ Friend Class frmBrowser2
                 ' already deleted stay deleted.
                 If isProtected AndAlso Not deleteAll Then
                     Dim dr As DialogResult
-                    If bothIdx = endIdx Then
+                    If startIdx = endIdx Then
                         dr = MessageBox.Show("Selected image is pinned. Do you still want to delete it?", "TimeSnapper", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
                     Else
                         dr = MessageBox.Show("Some/all of the selected images are pinned. Do you still want to delete them?", "TimeSnapper", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
@@ -1245,8 +1245,7 @@ Friend Class frmBrowser2
     End Sub
 
     Private Function CalculateScoreAsynch() As Decimal
-        Dim d As Decimal = m_scoreCard.GetGrade(m_selectedDay.Date)
-        Return d
+        Return m_scoreCard.GetGrade(m_selectedDay.Date)
     End Function
 
     Private Delegate Function CalculateScoreDelegate() As Decimal
@@ -1549,23 +1548,23 @@ Friend Class frmBrowser2
     Private Sub PinSelectedImages(ByVal pin As Boolean, Optional ByVal justTheCurrentOne As Boolean = False)
         If m_activity.Rows.Count = 0 Then Exit Sub
 
-        Dim bothIdx As Integer
+        Dim startIdx As Integer
         Dim endIdx As Integer
         If justTheCurrentOne Then
-            bothIdx = Me.timebar.SelectedIndex
-            endIdx = bothIdx
+            startIdx = Me.timebar.SelectedIndex
+            endIdx = startIdx
         Else
-            bothIdx = Math.Min(timebar.SelectionStartIndex, timebar.SelectedIndex)
+            startIdx = Math.Min(timebar.SelectionStartIndex, timebar.SelectedIndex)
             endIdx = Math.Max(timebar.SelectionStartIndex, timebar.SelectedIndex)
         End If
 
         ' With no range, SelectionStartIndex is -1, so only the selected image is used.
-        If bothIdx = -1 Then
-            bothIdx = endIdx
+        If startIdx = -1 Then
+            startIdx = endIdx
         End If
 
         Dim activityIds As New List(Of Integer)
-        For I As Integer = bothIdx To endIdx
+        For I As Integer = startIdx To endIdx
             Dim activityId As Integer = CInt(m_activity.Rows(I)("Id"))
             activityIds.Add(activityId)
         Next
@@ -1573,7 +1572,7 @@ Friend Class frmBrowser2
         ' The database is updated first. The in-memory Protect values are set afterwards so the
         ' pin button and delete prompt match the stored state.
         Common.DB.PinScreenshots(activityIds, pin)
-        For I As Integer = bothIdx To endIdx
+        For I As Integer = startIdx To endIdx
             m_activity.Rows(I)("Protect") = If(pin, 1, 0)
         Next
         UpdatePinButtonState(pin)

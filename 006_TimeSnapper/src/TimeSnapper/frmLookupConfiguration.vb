@@ -104,10 +104,10 @@ Partial Public Class frmLookupConfiguration
                 'Enter the selected value into the flag as text
                 actualField.ClearRedirectFields()
                 ' Only non-blank column names become redirect fields.
-                For page As Integer = 1 To 6
-                    Dim strTmp As String = m_redirectTextBoxes(page - 1).Text.Trim()
-                    If strTmp <> String.Empty Then actualField.AddRedirectField(page, strTmp)
-                Next page
+                For index As Integer = 1 To 6
+                    Dim strTmp As String = m_redirectTextBoxes(index - 1).Text.Trim()
+                    If strTmp <> String.Empty Then actualField.AddRedirectField(index, strTmp)
+                Next index
                 Flags.AssignTextFields(lookupForm.SelectedRow, m_fieldInfo.Number, testFlag, actualField)
 
                 'Display the return fields in the test results

@@ -126,7 +126,7 @@ Partial Friend Class frmOptions
 
         ' Val reads digits up to the "%", so "50%" gives 0.5. The result is clamped to 0.01..1:
         ' "0%" or non-numeric text gives 0.01, and "250%" gives 1.
-        testSnapper.Resolution = Math.Max(Math.Min((Val(txtResolution.Text) / 100), 1), 0.01)
+        testSnapper.Resolution = Math.Max(Math.Min(Val(txtResolution.Text) / 100, 1), 0.01)
         ' Quality is clamped to 0..100 for the preview only; SaveSettings stores the raw value.
         testSnapper.Quality = CInt(Math.Max(Math.Min(Val(txtQuality.Text), 100), 0))
         testSnapper.ImageFormat = Common.TextToImageFormat(cboFileType.Text)
@@ -141,16 +141,16 @@ Partial Friend Class frmOptions
     ''' If no button is checked, 0 is returned, which is the All screens Tag.
     ''' </summary>
     Private Function GetCaptureScreenOption() As Integer
-        Dim option1 As Integer
+        Dim captureScreen As Integer
 
         For Each rb As RadioButton In m_rbsCaptureScreens
             If rb.Checked Then
-                option1 = CInt(rb.Tag)
+                captureScreen = CInt(rb.Tag)
                 Exit For
             End If
         Next
 
-        Return option1
+        Return captureScreen
     End Function
 
     ''' <summary>
@@ -170,7 +170,7 @@ Partial Friend Class frmOptions
             Dim f As New FileInfo(filename)
             ' Math.Round rounds halves to even: 1536 bytes is 1.5 KB and becomes 2, while 2560
             ' bytes is 2.5 KB and also becomes 2.
-            Return CInt(Math.Round(f.Length / (1024)))
+            Return CInt(Math.Round(f.Length / 1024))
         Else
             Return 0
         End If
@@ -286,7 +286,7 @@ Partial Friend Class frmOptions
 
     Private Sub LoadFromSettings()
         Dim exactMatch As String
-        Dim idx As Integer, resolutionCount As Integer
+        Dim idx As Integer, screenCount As Integer
 
         cboFileType.Text = MySettings.ImageFormat
         ' A value missing from the list, such as 0.75 giving "75%", is shown as free text rather
@@ -307,10 +307,10 @@ Partial Friend Class frmOptions
         End If
         ' This counts monitors. Screen 1 is never disabled and All screens is enabled whenever at
         ' least one monitor exists.
-        resolutionCount = System.Windows.Forms.Screen.AllScreens.Length
-        rbAllScreens.Enabled = (resolutionCount > 0)
-        rbScreen2.Enabled = (resolutionCount > 1)
-        rbScreen3.Enabled = (resolutionCount > 2)
+        screenCount = System.Windows.Forms.Screen.AllScreens.Length
+        rbAllScreens.Enabled = (screenCount > 0)
+        rbScreen2.Enabled = (screenCount > 1)
+        rbScreen3.Enabled = (screenCount > 2)
         SetCaptureScreenOption(MySettings.CaptureScreen)
 
         chkMaxAllowedSpace.Checked = MySettings.ArchiveMaximumAllowedSpaceChecked
@@ -951,11 +951,11 @@ Partial Friend Class frmOptions
             Next
 
             If pluginsLoaded.Count = 0 Then
-                MessageBox.Show(If(wasZipped, "File(s) were", "The file was").ToString & " imported, but no plugin was found to load." & vbCrLf & vbCrLf & "A Plugin file must end with 'Plugin.dll' (e.g. 'MySamplePlugin.dll')", Me.Text, _
+                MessageBox.Show(If(wasZipped, "File(s) were", "The file was") & " imported, but no plugin was found to load." & vbCrLf & vbCrLf & "A Plugin file must end with 'Plugin.dll' (e.g. 'MySamplePlugin.dll')", Me.Text, _
                  MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 Dim allPlugins As String = String.Join(vbCrLf & vbTab, pluginsLoaded.ToArray)
-                MessageBox.Show("New plugin" & If(pluginsLoaded.Count > 1, "s", "").ToString & " loaded... " & vbCrLf & vbCrLf & vbTab & allPlugins & vbCrLf & vbCrLf & "Best of luck!", Me.Text, _
+                MessageBox.Show("New plugin" & If(pluginsLoaded.Count > 1, "s", "") & " loaded... " & vbCrLf & vbCrLf & vbTab & allPlugins & vbCrLf & vbCrLf & "Best of luck!", Me.Text, _
                                 MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 Common.MySettings.NotifyPlugins(TimeSnapperPluginAPI.TimeSnapperEvent.PluginsLoaded, New TimeSnapperPluginAPI.PluginsLoadedEventArgs(Common.MySettings.Plugins))

@@ -18,7 +18,7 @@ Partial Class frmTimesheetConfiguration
     Friend WithEvents btnOk As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents lblTaskLookupConnectionString As System.Windows.Forms.Label
+    Friend WithEvents lblDateFormat As System.Windows.Forms.Label
     Friend WithEvents txtConnectionString As System.Windows.Forms.TextBox
     Friend WithEvents txtDateFormat As System.Windows.Forms.TextBox
     Friend WithEvents txtBeforeSubmit As System.Windows.Forms.TextBox
@@ -47,7 +47,7 @@ Partial Class frmTimesheetConfiguration
         Me.txtConnectionString = New System.Windows.Forms.TextBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.txtDateFormat = New System.Windows.Forms.TextBox
-        Me.lblTaskLookupConnectionString = New System.Windows.Forms.Label
+        Me.lblDateFormat = New System.Windows.Forms.Label
         Me.txtBeforeSubmit = New System.Windows.Forms.TextBox
         Me.txtForEachRow = New System.Windows.Forms.TextBox
         Me.btnTestBeforeSubmit = New System.Windows.Forms.Button
@@ -119,13 +119,13 @@ Partial Class frmTimesheetConfiguration
         Me.txtDateFormat.TabIndex = 3
         Me.txtDateFormat.Text = ""
         '
-        'lblTaskLookupConnectionString
+        'lblDateFormat
         '
-        Me.lblTaskLookupConnectionString.Location = New System.Drawing.Point(8, 72)
-        Me.lblTaskLookupConnectionString.Name = "lblTaskLookupConnectionString"
-        Me.lblTaskLookupConnectionString.Size = New System.Drawing.Size(96, 16)
-        Me.lblTaskLookupConnectionString.TabIndex = 2
-        Me.lblTaskLookupConnectionString.Text = "Date Format"
+        Me.lblDateFormat.Location = New System.Drawing.Point(8, 72)
+        Me.lblDateFormat.Name = "lblDateFormat"
+        Me.lblDateFormat.Size = New System.Drawing.Size(96, 16)
+        Me.lblDateFormat.TabIndex = 2
+        Me.lblDateFormat.Text = "Date Format"
         '
         'txtBeforeSubmit
         '
@@ -304,7 +304,7 @@ Partial Class frmTimesheetConfiguration
         Me.Controls.Add(Me.txtConnectionString)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.txtDateFormat)
-        Me.Controls.Add(Me.lblTaskLookupConnectionString)
+        Me.Controls.Add(Me.lblDateFormat)
         Me.Controls.Add(Me.btnOk)
         Me.Controls.Add(Me.btnCancel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog

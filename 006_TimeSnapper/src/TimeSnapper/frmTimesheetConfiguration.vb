@@ -156,14 +156,14 @@ Partial Public Class frmTimesheetConfiguration
 
     Private Sub InsertComboItemInTextBox(ByVal cboKeywords As ComboBox, ByVal txtQuery As TextBox)
 
-        Dim temp As String = Split(cboKeywords.SelectedValue.ToString(), ":")(0)
+        Dim keyword As String = Split(cboKeywords.SelectedValue.ToString(), ":")(0)
 
         If txtQuery.SelectionStart = -1 Then
-            txtQuery.Text = temp & txtQuery.Text
+            txtQuery.Text = keyword & txtQuery.Text
         Else
             ' SelectedText replaces the current selection, or inserts at the caret when nothing is
             ' selected.
-            txtQuery.SelectedText = temp
+            txtQuery.SelectedText = keyword
         End If
     End Sub
 End Class
