@@ -101,7 +101,7 @@ Public Class ImageComparer
                 ' The mask stops the sign bit spreading into the top byte. For example, &H80000000
                 ' becomes &H00800000, not &HFF800000.
                 result = ((result And &HFFFFFF00) \ &H100) And &HFFFFFF   ' >>> 8 
-                result = result Xor crcLookup(CInt(crcLookupIndex))
+                result = result Xor crcLookup(crcLookupIndex)
             Next
         End Sub
 

@@ -151,8 +151,7 @@ Friend Class Settings
 
     Public Property CaptureScreen() As Integer
         Get
-            Dim val As Integer = CInt(GetPropertyValue("CaptureScreen", 0))
-            Return val
+            Return CInt(GetPropertyValue("CaptureScreen", 0))
         End Get
         Set(ByVal value As Integer)
             m_props.Set("CaptureScreen", value.ToString)
@@ -184,8 +183,7 @@ Friend Class Settings
 
     Public Property DayBrowserImageOption() As Integer
         Get
-            Dim val As Integer = CInt(GetPropertyValue("DayBrowserImageOption", 2))
-            Return val
+            Return CInt(GetPropertyValue("DayBrowserImageOption", 2))
         End Get
         Set(ByVal value As Integer)
             m_props.Set("DayBrowserImageOption", value.ToString)
@@ -194,8 +192,7 @@ Friend Class Settings
 
     Public Property DayBrowserPlaySpeed() As String
         Get
-            Dim val As String = GetPropertyValue("DayBrowserPlaySpeed", "300 ms")
-            Return val
+            Return GetPropertyValue("DayBrowserPlaySpeed", "300 ms")
         End Get
         Set(ByVal value As String)
             m_props.Set("DayBrowserPlaySpeed", value)

@@ -93,9 +93,7 @@ Namespace Snapper
             snapshotTaker.ImageFormat = Common.TextToImageFormat(cboFileType.Text)
             snapshotTaker.CaptureScreen = Me.GetCaptureScreenOption()
 
-            Dim filename As String = snapshotTaker.TakeSnapshot(System.IO.Path.GetTempPath() & "\TimeSnapperTestFile")
-
-            CreateTestImage = filename
+            Return snapshotTaker.TakeSnapshot(System.IO.Path.GetTempPath() & "\TimeSnapperTestFile")
         End Function
 
         ''' <summary>

@@ -65,8 +65,8 @@ Namespace Snapper
                 m_points = New SortedList
                 m_checkMarks = New SortedList
                 m_busyIntervals = New SortedList
-            Catch x As Exception
-                MsgBox(x.ToString)
+            Catch ex As Exception
+                MsgBox(ex.ToString)
             End Try
         End Sub
 
@@ -77,7 +77,7 @@ Namespace Snapper
 
         Private Sub DrawSunkenLine(ByVal g As Graphics, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
             g.DrawLine(SystemPens.ControlDark, x1, y1, x2, y2)
-            g.DrawLine(SystemPens.ControlLight, x1, CSng(y1 + 1), x2, CSng(y2 + 1))
+            g.DrawLine(SystemPens.ControlLight, x1, y1 + 1, x2, y2 + 1)
         End Sub
 
         Private Sub DrawTimeAxis(ByVal g As Graphics)
@@ -90,7 +90,7 @@ Namespace Snapper
             Dim tickIncrement As Single 'how wide one hour is, in pixels
             ' Dividing the usable width by hours gives, for example, (488 - 30) / 8 = 57.25 pixels
             ' per hour.
-            tickIncrement = CSng((Me.Width - 2 * 15) / (nTicks - 1))
+            tickIncrement = CSng((Me.Width - 2 * Margin) / (nTicks - 1))
             DrawSunkenLine(g, Margin, AxisTop, Me.Width - Margin, AxisTop)
 
             Dim state As Drawing2D.GraphicsState
@@ -106,7 +106,7 @@ Namespace Snapper
             Dim y As Single
             For i As Integer = 0 To nTicks - 1
                 'draw the unit mark for every hour
-                g.DrawLine(SystemPens.ControlDark, x, y, x, y + 4)
+                g.DrawLine(SystemPens.ControlDark, x, y, x, y + TickerSize)
                 'draw the text caption only if it won't be too close to the previous caption (or if it's first) 
                 Dim captionSize As SizeF
                 captionSize = g.MeasureString(TimeAsString(hour), Me.Font)
@@ -388,7 +388,7 @@ Namespace Snapper
             ' An empty list yields index 0.
             If m_points.Count = 0 Then Return 0
             Dim max As DateTime = TimePoint(0)
-            Dim previousDistance As Single
+            Dim distance As Single
             Dim closestIndex As Integer = 0
             Dim minDistance As Single = Single.MaxValue
             'Find the index of the point closest to the mouse position
@@ -396,10 +396,10 @@ Namespace Snapper
                 Dim pointX As Single = FindX(TimePoint(idx))
                 ' Mouse x is in client coordinates, while FindX is margin-relative. Because of the
                 ' strict comparison, a tie goes to the earlier point.
-                previousDistance = Math.Abs(mouseX - Margin - pointX)
-                If previousDistance < minDistance Then
+                distance = Math.Abs(mouseX - Margin - pointX)
+                If distance < minDistance Then
                     closestIndex = idx
-                    minDistance = previousDistance
+                    minDistance = distance
                 End If
             Next
             Return closestIndex
